@@ -1,0 +1,205 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmNumberCleaner
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
+        Me.OK_Button = New System.Windows.Forms.Button
+        Me.Cancel_Button = New System.Windows.Forms.Button
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.txtFileSample = New System.Windows.Forms.TextBox
+        Me.txtValue = New System.Windows.Forms.TextBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.chkUsePatternFile = New System.Windows.Forms.CheckBox
+        Me.chkRemoveNonNumeric = New System.Windows.Forms.CheckBox
+        Me.chkRemoveFormatting = New System.Windows.Forms.CheckBox
+        Me.txtTrimSize = New System.Windows.Forms.TextBox
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.TableLayoutPanel1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'TableLayoutPanel1
+        '
+        Me.TableLayoutPanel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TableLayoutPanel1.ColumnCount = 2
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Controls.Add(Me.OK_Button, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Cancel_Button, 1, 0)
+        Me.TableLayoutPanel1.Location = New System.Drawing.Point(277, 262)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+        Me.TableLayoutPanel1.RowCount = 1
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Size = New System.Drawing.Size(146, 29)
+        Me.TableLayoutPanel1.TabIndex = 0
+        '
+        'OK_Button
+        '
+        Me.OK_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.OK_Button.Location = New System.Drawing.Point(3, 3)
+        Me.OK_Button.Name = "OK_Button"
+        Me.OK_Button.Size = New System.Drawing.Size(67, 23)
+        Me.OK_Button.TabIndex = 0
+        Me.OK_Button.Text = "OK"
+        '
+        'Cancel_Button
+        '
+        Me.Cancel_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Cancel_Button.Location = New System.Drawing.Point(76, 3)
+        Me.Cancel_Button.Name = "Cancel_Button"
+        Me.Cancel_Button.Size = New System.Drawing.Size(67, 23)
+        Me.Cancel_Button.TabIndex = 1
+        Me.Cancel_Button.Text = "Cancel"
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(12, 92)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(64, 13)
+        Me.Label3.TabIndex = 17
+        Me.Label3.Text = "File Sample:"
+        '
+        'txtFileSample
+        '
+        Me.txtFileSample.Location = New System.Drawing.Point(11, 111)
+        Me.txtFileSample.Multiline = True
+        Me.txtFileSample.Name = "txtFileSample"
+        Me.txtFileSample.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtFileSample.Size = New System.Drawing.Size(411, 105)
+        Me.txtFileSample.TabIndex = 16
+        '
+        'txtValue
+        '
+        Me.txtValue.Location = New System.Drawing.Point(170, 19)
+        Me.txtValue.Name = "txtValue"
+        Me.txtValue.Size = New System.Drawing.Size(54, 20)
+        Me.txtValue.TabIndex = 15
+        Me.txtValue.Text = "0"
+        Me.txtValue.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(12, 22)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(153, 13)
+        Me.Label1.TabIndex = 14
+        Me.Label1.Text = "Field position of value to clean:"
+        '
+        'chkUsePatternFile
+        '
+        Me.chkUsePatternFile.AutoSize = True
+        Me.chkUsePatternFile.Location = New System.Drawing.Point(240, 65)
+        Me.chkUsePatternFile.Name = "chkUsePatternFile"
+        Me.chkUsePatternFile.Size = New System.Drawing.Size(101, 17)
+        Me.chkUsePatternFile.TabIndex = 18
+        Me.chkUsePatternFile.Text = "Use Pattern file."
+        Me.chkUsePatternFile.UseVisualStyleBackColor = True
+        '
+        'chkRemoveNonNumeric
+        '
+        Me.chkRemoveNonNumeric.AutoSize = True
+        Me.chkRemoveNonNumeric.Checked = True
+        Me.chkRemoveNonNumeric.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkRemoveNonNumeric.Location = New System.Drawing.Point(240, 21)
+        Me.chkRemoveNonNumeric.Name = "chkRemoveNonNumeric"
+        Me.chkRemoveNonNumeric.Size = New System.Drawing.Size(183, 17)
+        Me.chkRemoveNonNumeric.TabIndex = 19
+        Me.chkRemoveNonNumeric.Text = "Remove non numeric characters."
+        Me.chkRemoveNonNumeric.UseVisualStyleBackColor = True
+        '
+        'chkRemoveFormatting
+        '
+        Me.chkRemoveFormatting.AutoSize = True
+        Me.chkRemoveFormatting.Checked = True
+        Me.chkRemoveFormatting.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkRemoveFormatting.Location = New System.Drawing.Point(240, 42)
+        Me.chkRemoveFormatting.Name = "chkRemoveFormatting"
+        Me.chkRemoveFormatting.Size = New System.Drawing.Size(118, 17)
+        Me.chkRemoveFormatting.TabIndex = 20
+        Me.chkRemoveFormatting.Text = "Remove formatting."
+        Me.chkRemoveFormatting.UseVisualStyleBackColor = True
+        '
+        'txtTrimSize
+        '
+        Me.txtTrimSize.Location = New System.Drawing.Point(170, 45)
+        Me.txtTrimSize.Name = "txtTrimSize"
+        Me.txtTrimSize.Size = New System.Drawing.Size(54, 20)
+        Me.txtTrimSize.TabIndex = 22
+        Me.txtTrimSize.Text = "100"
+        Me.txtTrimSize.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(12, 48)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(53, 13)
+        Me.Label2.TabIndex = 21
+        Me.Label2.Text = "Trim Size:"
+        '
+        'frmNumberCleaner
+        '
+        Me.AcceptButton = Me.OK_Button
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.Cancel_Button
+        Me.ClientSize = New System.Drawing.Size(435, 303)
+        Me.Controls.Add(Me.txtTrimSize)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.chkRemoveFormatting)
+        Me.Controls.Add(Me.chkRemoveNonNumeric)
+        Me.Controls.Add(Me.chkUsePatternFile)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.txtFileSample)
+        Me.Controls.Add(Me.txtValue)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.TableLayoutPanel1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.HelpButton = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmNumberCleaner"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "File Number Cleaner"
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txtFileSample As System.Windows.Forms.TextBox
+    Friend WithEvents txtValue As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents chkUsePatternFile As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRemoveNonNumeric As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRemoveFormatting As System.Windows.Forms.CheckBox
+    Friend WithEvents txtTrimSize As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+
+End Class
