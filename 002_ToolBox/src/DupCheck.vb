@@ -76,7 +76,7 @@ Public Class DupCheck
     ''' Expected order is root path, source file, column position. The root path is joined to the
     ''' file name with no separator, so it needs a trailing one.
     ''' </summary>
-    Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+    Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
         mWSRootPath = CStr(arg(0))
         mFileToDup = CStr(arg(1))
         mFieldPos = CInt(arg(2))
@@ -178,15 +178,15 @@ Public Class DupCheck
             Dim sValNext As String
 
             Fields = DupList.Count
-            ' Every item except the last is compared only with the one after it; the last is
-            ' compared with the one before.
+            ' Every item is compared with the one after it and the one before, so each item of a
+            ' run of equal values is a duplicate.
             For i = 0 To Fields - 1 Step 1
                 sVal = DupList(i).Value
 
                 ' Check forward
                 If i + 1 <= Fields - 1 Then
                     sValNext = DupList(i + 1).Value
-                    If sVal = sValNext Then
+                    If sVal = sValNext OrElse (i > 0 AndAlso sVal = DupList(i - 1).Value) Then
                         DupList(i).Duplicate = True
                         iDuplicateCount += 1
                     End If

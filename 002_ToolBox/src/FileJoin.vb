@@ -32,7 +32,7 @@ Public Class FileJoin
         mCancelWork = True
     End Sub
 
-    Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+    Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
         'strWSRootPath, shell
         mWSRootPath = CStr(arg(0))
         ' arg(1) must be a String array, or CType throws.

@@ -47,7 +47,7 @@ Public Class FilePad
         Me.mCancelWork = True
     End Sub
 
-    Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+    Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
         Me.mWSRootPath = CType(arg(0), String)
         Me.mFileTo = CType(arg(1), String)
     End Sub

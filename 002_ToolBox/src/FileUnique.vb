@@ -152,7 +152,7 @@ Public Class FileUnique
   End Sub
 
 
-  Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+  Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
     mWSRootPath = CType(arg(0), String)
     mFileToWorkOn = CType(arg(1), String)
     mFldPos = CType(arg(2), Integer)

@@ -35,7 +35,7 @@ Public Class FindReplace
         mCancelWork = True
     End Sub
 
-    Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+    Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
         'strWSRootPath, strFileCon, txtWhatSelected.Text, txtWhatReplace.Text
         mWSRootPath = CStr(arg(0))
         mFileTo = CStr(arg(1))

@@ -154,7 +154,7 @@ Public Class Mod10Check
 
     End Sub
 
-    Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+    Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
         Me.mWSRootPath = CType(arg(0), String)
         Me.mFileToWorkOn = CType(arg(1), String)
         Me.mCCPos = CType(arg(2), Integer)

@@ -206,7 +206,7 @@ Public Class NumberCleaner
   ''' Arguments in order: root path, input file, 1-based column, use pattern file, remove
   ''' non-numeric, remove formatting, trim size.
   ''' </summary>
-  Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+  Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
     mWSRootPath = CType(arg(0), String)
     mFileToWorkOn = CType(arg(1), String)
     mBTNPos = CType(arg(2), Integer)

@@ -1,4 +1,3 @@
-Imports ToolBox.IToolboxTool
 Imports System.Text
 
 Public Enum ToolBoxTool
@@ -35,7 +34,7 @@ Public Interface IToolboxTool
     Event WorkComplete()
     Sub DoWork()
     Sub CancelWork()
-    Sub SetArguments(ByVal arg() As Object)
+    Sub SetArguments(ByVal ParamArray arg() As Object)
 
 End Interface
 
@@ -72,7 +71,7 @@ Public Class UnixToWindows
         mCancelWork = True
     End Sub
 
-    Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+    Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
         mWSRootPath = CType(arg(0), String)
         mFileToConvert = CType(arg(1), String)
     End Sub
@@ -97,6 +96,7 @@ Public Class UnixToWindows
 
             str1 = System.IO.File.OpenText(mFileToConvert)
             str2 = System.IO.File.CreateText(OutputFile)
+            str2.NewLine = ControlChars.CrLf
 
             Dim fiFileInuse As New System.IO.FileInfo(mFileToConvert)
 
@@ -107,8 +107,8 @@ Public Class UnixToWindows
                 rnt = str1.Read()
                 iReadPos = iReadPos + 1
 
-                ' Each LF ends a record, and WriteLine writes it with the platform newline, which
-                ' is CRLF on Windows. All other characters are copied one by one.
+                ' Each LF ends a record, and WriteLine writes it with CRLF, whatever the platform's
+                ' newline. All other characters are copied one by one.
                 If rnt = 10 Then
                     If sbRecBuild IsNot Nothing Then
                         str2.WriteLine(sbRecBuild.ToString)
@@ -339,7 +339,7 @@ Public Class FilePurge
         RaiseEvent WorkComplete()
 
     End Sub
-    Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+    Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
         Dim strPurgeFieldList As String
         Dim strFileToWorkOnList As String
         Dim iPurgeID As Integer
@@ -510,7 +510,7 @@ Public Class FileSort
 
     End Sub
 
-    Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+    Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
         mWSRootPath = CType(arg(0), String)
         mFileToWorkOn = CType(arg(1), String)
         mFieldPos = CType(arg(2), Integer)

@@ -172,7 +172,7 @@ Public Class ZoneUpdate
   End Sub
 
 
-  Public Sub SetArguments(ByVal arg() As Object) Implements IToolboxTool.SetArguments
+  Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
     mWSRootPath = CType(arg(0), String)
     mFileToWorkOn = CType(arg(1), String)
     ' arg(2) is the 1-based phone column.
