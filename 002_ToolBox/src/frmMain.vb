@@ -521,7 +521,7 @@ Public Class frmMain
 
     Private Sub mnuGetUpdates_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGetUpdates.Click
         Dim url As String = My.Settings.UpdateURL
-        Dim path As String = Application.StartupPath & "\Update.exe"
+        Dim path As String = IO.Path.Combine(Application.StartupPath, "Update.exe")
         Dim arg As String = "-v {0} -u {1}"
 
 

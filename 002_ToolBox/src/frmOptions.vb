@@ -21,9 +21,10 @@ Public Class frmOptions
 
     Private Sub frmOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Defaults are only shown here and are not written to settings until OK is pressed, so
-        ' Cancel leaves the stored values empty.
+        ' Cancel leaves the stored values empty. The work spaces lie in WorkSpaces under this
+        ' folder, as ctlWorkSpace joins it.
         If My.Settings.WSPath = String.Empty Then
-            txtWSFolder.Text = Application.StartupPath & "\WorkSpaces\"
+            txtWSFolder.Text = Application.StartupPath & "\"
         Else
             txtWSFolder.Text = My.Settings.WSPath
         End If
