@@ -23,6 +23,6 @@ Public Class frmDuplicateCheck
     Private Sub frmDuplicateCheck_HelpButtonClicked(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
         ' The help file is looked up beside the executable; the topic path is relative to the
         ' inside of the .chm.
-        System.Windows.Forms.Help.ShowHelp(Me, Application.StartupPath & "\WELDAZO Toolbox.chm", HelpNavigator.Topic, "html\hs140.htm")
+        System.Windows.Forms.Help.ShowHelp(Me, Application.StartupPath & "\TM Toolbox.chm", HelpNavigator.Topic, "html\hs140.htm")
     End Sub
 End Class

@@ -42,6 +42,6 @@ Public Class frmFileJoin
     Private Sub frmFileJoin_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
         ' The help file is looked up beside the executable, not in the working directory.
         System.Windows.Forms.Help.ShowHelp(Me, Application.StartupPath & _
-        "\" & "WELDAZO Toolbox.chm", HelpNavigator.Topic, "html\hs150.htm")
+        "\" & "TM Toolbox.chm", HelpNavigator.Topic, "html\hs150.htm")
     End Sub
 End Class

@@ -179,7 +179,7 @@ Public Class frmFileLayout
     End Sub
 
     Private Sub frmFileLayout_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
-        Help.ShowHelp(Me, Application.StartupPath & "\WELDAZO Toolbox.chm", HelpNavigator.Topic, "html\hs155.htm")
+        Help.ShowHelp(Me, Application.StartupPath & "\TM Toolbox.chm", HelpNavigator.Topic, "html\hs155.htm")
     End Sub
 
 End Class

@@ -249,7 +249,7 @@ Public Class frmUnique
         'Returns: Nothing.
         'Assume:  Nothing.
         '**************************************************
-        Help.ShowHelp(Me, Application.StartupPath & "\WELDAZO Toolbox.chm",
+        Help.ShowHelp(Me, Application.StartupPath & "\TM Toolbox.chm",
                       HelpNavigator.Topic, "html\hs195.htm")
     End Sub
 
