@@ -35,12 +35,14 @@ Public Class frmMain
 
             If Not Integer.TryParse(StrVersion, IntCurrentVersionNumber) Then
                 MessageBox.Show("Invalid  current version number", "CALMETIX Update", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.Close()
                 Exit Sub
             End If
 
 
             If StrServer = String.Empty Then
                 MessageBox.Show("Invalid  URL", "CALMETIX Update", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.Close()
                 Exit Sub
             End If
 
