@@ -169,14 +169,11 @@ Public Class frmUnique
         'Returns: Nothing.
         'Assume:  Nothing.
         '***************************************************
-        Dim x As Integer
-        ' x is never assigned, so item 0 of the selection is taken each pass. Removing it shrinks
-        ' the selection until the loop ends.
-        While ListBox1.SelectedIndices.Count > 0
-            ListBox2.Items.Add(ListBox1.SelectedItems(x))
-            ' Must follow the Add, because after the Remove index 0 points to a different item.
-            ListBox1.Items.Remove(ListBox1.SelectedItems(x))
-        End While
+        ' The selection is copied first, because each Remove changes it.
+        For Each x As Object In ListBox1.SelectedItems.Cast(Of Object).ToArray
+            ListBox2.Items.Add(x)
+            ListBox1.Items.Remove(x)
+        Next
 
     End Sub
 
@@ -187,13 +184,12 @@ Public Class frmUnique
         'Returns: Nothing.
         'Assume:  Nothing.
         '***************************************************
-        Dim x As Integer
-        While ListBox2.SelectedIndices.Count > 0
+        For Each x As Object In ListBox2.SelectedItems.Cast(Of Object).ToArray
             ' ListBox1 is Sorted, so returned items go back to their sorted place. ListBox2 keeps
             ' the order in which items were moved.
-            ListBox1.Items.Add(ListBox2.SelectedItems(x))
-            ListBox2.Items.Remove(ListBox2.SelectedItems(x))
-        End While
+            ListBox1.Items.Add(x)
+            ListBox2.Items.Remove(x)
+        Next
     End Sub
 
     Private Sub btnRemoveAll_Click(sender As Object, e As EventArgs) Handles btnRemoveAll.Click

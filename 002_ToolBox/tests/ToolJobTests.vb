@@ -135,6 +135,27 @@ Public Class ToolJobTests
         Assert.Contains("2 Records Exported.", messages)
     End Sub
 
+    ''' <summary>
+    ''' The dialog as ctlWorkSpace creates it: Get Values, then ">>" and "<<" move every value.
+    ''' </summary>
+    <Fact>
+    Public Sub UniqueDialog_AddAllAndRemoveAll_MoveEveryValue()
+        Dim root As String = NewWorkSpace()
+        Using dlg As New frmUnique(AddFile(root, "1,IL", "2,CA", "3,il", "4,NY", "5,CA"))
+            dlg.Show()
+            dlg.txtValue.Text = "2"
+            dlg.btnDo.PerformClick()
+            Dim values() As Object = dlg.ListBox1.Items.Cast(Of Object).ToArray
+            Assert.Equal(4, values.Length)
+            dlg.btnAddAll.PerformClick()
+            Assert.Equal(values, dlg.ListBox2.Items.Cast(Of Object))
+            Assert.Empty(dlg.ListBox1.Items)
+            dlg.btnRemoveAll.PerformClick()
+            Assert.Equal(values, dlg.ListBox1.Items.Cast(Of Object))
+            Assert.Empty(dlg.ListBox2.Items)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UnixToWindows_EndsEachLineWithCrLf()
         Dim root As String = NewWorkSpace()
