@@ -323,9 +323,9 @@ Public Class ctlWorkSpace
     Private Delegate Sub ProgressDelegate(ByVal value As Single)
 
     Private Sub Progress_UpdateUI(ByVal value As Single)
-        ' The bar keeps the default range of 0 to 100, and a value outside it throws. CInt rounds
-        ' to nearest, so 49.5 becomes 50.
-        Me.pgBar1.Value = CInt(value)
+        ' The bar keeps the default range of 0 to 100; a value past it shows a full bar. CInt
+        ' rounds to nearest, so 49.5 becomes 50.
+        Me.pgBar1.Value = Math.Min(CInt(value), Me.pgBar1.Maximum)
     End Sub
 
     ''' <summary>

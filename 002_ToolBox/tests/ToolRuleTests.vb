@@ -68,6 +68,18 @@ Public Class ToolRuleTests
         Assert.Equal(expected.Split("|"c), Result(root, "Sort"))
     End Sub
 
+    ''' <summary>
+    ''' Byte estimates of files with LF line ends go past 100 percent; the bar then shows full.
+    ''' </summary>
+    <Fact>
+    Public Sub ProgressPastTheMaximum_ShowsAFullBar()
+        Using ws As New ctlWorkSpace(99)
+            ws.CreateControl()
+            GetType(ctlWorkSpace).GetMethod("onProgress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ws, {110.0F})
+            Assert.Equal(100, ws.pgBar1.Value)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PurgeFile_MalformedLine_StopsTheRun()
         Dim root As String = NewWorkSpace()
