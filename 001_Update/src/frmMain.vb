@@ -91,7 +91,9 @@ Public Class frmMain
                                 GetHTTPFile(StrFiles(0), StrLocalFile)
                                 My.Computer.FileSystem.WriteAllText(Application.StartupPath + "\restart", "", False)
                             Catch ex As Exception
-                                My.Computer.FileSystem.RenameFile(StrLocalBack, StrFiles(1))
+                                'Drop a partial download and put back the old file, if there was one
+                                If IO.File.Exists(StrLocalFile) Then IO.File.Delete(StrLocalFile)
+                                If IO.File.Exists(StrLocalBack) Then My.Computer.FileSystem.RenameFile(StrLocalBack, (New FileInfo(StrLocalFile)).Name)
                                 MessageBox.Show(ex.Message, "CALMETIX Update", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End Try
 
@@ -146,8 +148,8 @@ Public Class frmMain
             l_webResponse = l_webRequest.GetResponse()
             oReadStream = l_webResponse.GetResponseStream()
 
-            'Set the length to a auto field
-            ProgressBar1.Maximum = CInt(l_webResponse.ContentLength)
+            'Set the length to a auto field; a response without a length (-1) leaves the bar empty
+            ProgressBar1.Maximum = CInt(Math.Max(l_webResponse.ContentLength, 0))
             ProgressBar1.Value = 0
             Dim intCurPos As Integer = 0
             oWriteStream = System.IO.File.Create(localName)

@@ -8,8 +8,12 @@ Imports System.Threading
 ''' </summary>
 Public Class UpdateTests
 
+    ''' <summary>
+    ''' zones.txt comes without a length, as a server that streams its answer sends it; the file
+    ''' for data/pattern.txt is missing, so the old one is put back.
+    ''' </summary>
     <Fact>
-    Public Sub NewerVersion_ReplacesTheFileAndKeepsTheOldOne()
+    Public Sub NewerVersion_ReplacesTheFilesAndPutsBackOneThatFails()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "UpdateTests_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         ' Update.exe and the libraries it loads, as the build puts them beside ToolBox.exe.
@@ -18,6 +22,9 @@ Public Class UpdateTests
             File.Copy(f, Path.Combine(folder, Path.GetFileName(f)))
         Next
         File.WriteAllText(Path.Combine(folder, "zones.txt"), "old")
+        Directory.CreateDirectory(Path.Combine(folder, "data"))
+        File.WriteAllText(Path.Combine(folder, "data", "pattern.txt"), "old")
+        Dim missingAsked As New ManualResetEvent(False)
 
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
@@ -31,10 +38,17 @@ Public Class UpdateTests
                 Try
                     While True
                         Dim context As HttpListenerContext = server.GetContext()
-                        Dim body As String = "new"
-                        If context.Request.Url.AbsolutePath = "/update.txt" Then body = "4.0.0.1" & vbCrLf & url & "zones.txt,zones.txt" & vbCrLf
-                        Dim bytes() As Byte = Text.Encoding.ASCII.GetBytes(body)
-                        context.Response.ContentLength64 = bytes.Length
+                        Dim bytes() As Byte = Text.Encoding.ASCII.GetBytes("new")
+                        Select Case context.Request.Url.AbsolutePath
+                            Case "/update.txt"
+                                bytes = Text.Encoding.ASCII.GetBytes("4.0.0.1" & vbCrLf & url & "zones.txt,zones.txt" & vbCrLf & url & "missing.txt,data/pattern.txt" & vbCrLf)
+                                context.Response.ContentLength64 = bytes.Length
+                            Case "/zones.txt"
+                                context.Response.SendChunked = True
+                            Case Else
+                                context.Response.StatusCode = 404
+                                missingAsked.Set()
+                        End Select
                         context.Response.OutputStream.Write(bytes, 0, bytes.Length)
                         context.Response.Close()
                     End While
@@ -55,6 +69,12 @@ Public Class UpdateTests
             Assert.True(File.Exists(Path.Combine(folder, "restart")), "Update.exe left no restart marker.")
             Assert.Equal("new", File.ReadAllText(Path.Combine(folder, "zones.txt")))
             Assert.Equal("old", File.ReadAllText(Path.Combine(folder, "zones.bak")))
+            Assert.True(missingAsked.WaitOne(30000), "Update.exe did not ask for the missing file.")
+            waited.Restart()
+            While Not File.Exists(Path.Combine(folder, "data", "pattern.txt")) AndAlso waited.Elapsed.TotalSeconds < 10
+                Thread.Sleep(200)
+            End While
+            Assert.Equal("old", File.ReadAllText(Path.Combine(folder, "data", "pattern.txt")))
         Finally
             If Not updater.HasExited Then updater.Kill()
             server.Stop()
