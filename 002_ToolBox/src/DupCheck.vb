@@ -110,6 +110,7 @@ Public Class DupCheck
             RaiseEvent ProgressMessage("Loading file.")
 
             Do While Reader.Peek <> -1
+                If mCancelWork Then Exit Do
 
                 sLine = Reader.ReadLine
                 ' Estimated bytes: characters plus 2 for CRLF, so "a,b" counts 5.
@@ -176,6 +177,8 @@ Public Class DupCheck
             Dim iDuplicateCount As Integer
             Dim sVal As String
             Dim sValNext As String
+            ' The line count of the first pass, for the export pass's progress.
+            Dim iLines As Integer = Fields
 
             Fields = DupList.Count
             ' Every item is compared with the one after it and the one before, so each item of a
@@ -214,6 +217,7 @@ Public Class DupCheck
             Dim sDup As String = String.Empty
             Dim LineNumber As Integer
             Do While Reader.Peek <> -1
+                If mCancelWork Then Exit Do
 
                 sLine = Reader.ReadLine
 
@@ -233,20 +237,21 @@ Public Class DupCheck
                 End If
 
                 If LineNumber Mod 100 = 0 Then
-                    ' Report progress based on percentage of Bytes processed:
-                    RaiseEvent ProgressValue(LineNumber / Fields * 100)
+                    ' Report progress based on percentage of lines processed:
+                    RaiseEvent ProgressValue(LineNumber / iLines * 100)
                 End If
 
             Loop
 
             sw.Stop()
             RaiseEvent ProgressMessage("Elapsed Time: " & sw.ElapsedMilliseconds.ToString & " ms")
-            ' Raised only when both passes finish. Errors and malformed lines end without it.
+            ' Raised when both passes finish, and after an error; malformed lines end without it.
             RaiseEvent WorkComplete()
 
         Catch ex As Exception
             ' Errors are reported as a message and not rethrown.
             RaiseEvent ProgressMessage("(ERROR) " & ex.Message)
+            RaiseEvent WorkComplete()
         Finally
             If Not Writer Is Nothing Then
                 Writer.Flush()

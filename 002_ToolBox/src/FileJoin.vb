@@ -48,6 +48,7 @@ Public Class FileJoin
 
         Dim TotalBytes As Long
         Dim BytesRead As Long
+        Dim Lines As Integer
         Dim sLine As String
         Dim sTempInputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
@@ -67,16 +68,16 @@ Public Class FileJoin
             For Each sFile As String In mFiles
                 Reader = System.IO.File.OpenText(sFile)
                 Do While Reader.Peek <> -1
+                    If mCancelWork Then Exit Do
 
                     sLine = Reader.ReadLine
                     BytesRead += sLine.Length + vbCrLf.Length
+                    Lines += 1
                     ' WriteLine ends every line with a line break, so the last line of one file
                     ' never runs into the first line of the next.
                     Writer.WriteLine(sLine)
 
-                    ' Fires only when the running estimate lands exactly on a multiple of
-                    ' 1,000,000.
-                    If BytesRead Mod 1000000 = 0 Then
+                    If Lines Mod 100 = 0 Then
                         ' Report progress based on percentage of Bytes processed:
                         RaiseEvent ProgressValue(BytesRead / TotalBytes * 100)
                     End If
@@ -93,6 +94,7 @@ Public Class FileJoin
 
         Catch ex As Exception
             RaiseEvent ProgressMessage("(ERROR) " & ex.Message)
+            RaiseEvent WorkComplete()
         Finally
             If Not Writer Is Nothing Then
                 Writer.Flush()

@@ -92,7 +92,9 @@ Public Class FileLayout
             reader = File.OpenText(Me.mFileTo)
             writer = File.CreateText(fileMapSource)
             RaiseEvent ProgressMessage("Loading file.")
+            Me.mfieldCount2 = Nothing
             While reader.Peek <> -1
+                If Me.mCancelWork Then Exit While
                 rawLine = reader.ReadLine()
                 ' Progress adds the characters read plus two for CRLF and compares that with the
                 ' file length in bytes, so the percentage is exact only for single-byte text with
@@ -111,9 +113,8 @@ Public Class FileLayout
                     Dim nsb As Text.StringBuilder
                     fieldCount = StringEx.SplitQuoted(rawLine, ",", """")
 
-                    ' The first non-empty line fixes the expected column count. It is kept in a
-                    ' field, so a later run on the same instance compares against the earlier
-                    ' file's count.
+                    ' The first non-empty line fixes the expected column count. It is cleared
+                    ' before each run, so a later run on the same instance counts its own file.
                     If Me.mfieldCount2 Is Nothing Then
                         Me.mfieldCount2 = fieldCount.GetLength(0)
                     ElseIf fieldCount.GetLength(0) <> Me.mfieldCount2 Then
@@ -234,6 +235,7 @@ Public Class FileLayout
             RaiseEvent WorkComplete()
         Catch ex As Exception
             RaiseEvent ProgressMessage("(ERROR) " & ex.Message)
+            RaiseEvent WorkComplete()
         Finally
             If writer IsNot Nothing Then
                 writer.Flush()

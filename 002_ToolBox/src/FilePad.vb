@@ -8,8 +8,7 @@ Public Class FilePad
 
 #Region "Memeber Variables"
     ''' <summary>
-    ''' This count only grows and is kept in a field, so a second run on the same instance pads to
-    ''' at least the earlier file's width.
+    ''' The widest line's column count, cleared at the start of each run.
     ''' </summary>
     Private mFieldCount As Integer?
     Private mFileTo As String
@@ -71,7 +70,9 @@ Public Class FilePad
             reader = File.OpenText(Me.mFileTo)
             writer = File.CreateText(fileMapSource)
             RaiseEvent ProgressMessage("Loading file.")
+            Me.mFieldCount = Nothing
             While reader.Peek <> -1
+                If Me.mCancelWork Then Exit While
                 rawLine = reader.ReadLine()
                 fileSizeCounter += rawLine.Length + vbCrLf.Length
 
@@ -106,6 +107,7 @@ Public Class FilePad
             ' passes.
             fileSizeCounter = 0
             While reader.Peek <> -1
+                If Me.mCancelWork Then Exit While
                 rawLine = reader.ReadLine()
                 fileSizeCounter += rawLine.Length + vbCrLf.Length
 
@@ -141,6 +143,7 @@ Public Class FilePad
             RaiseEvent WorkComplete()
         Catch ex As Exception
             RaiseEvent ProgressMessage("(ERROR) " & ex.Message)
+            RaiseEvent WorkComplete()
         Finally
             If writer IsNot Nothing Then
                 writer.Flush()

@@ -67,6 +67,7 @@ Public Class FileUnique
 
       RaiseEvent ProgressMessage("Loading file.")
       Do While myStreamReader.Peek <> -1
+        If mCancelWork Then Exit Do
         outputText = myStreamReader.ReadLine()
         bytesProcessed += outputText.Length + vbCrLf.Length
 

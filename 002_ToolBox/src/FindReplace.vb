@@ -66,18 +66,17 @@ Public Class FindReplace
             Writer = System.IO.File.CreateText(sTempInputFile)
             RaiseEvent ProgressMessage("Loading file.")
             Do While Reader.Peek <> -1
+                If mCancelWork Then Exit Do
 
                 sLine = Reader.ReadLine
                 ' Estimated bytes: characters plus 2 for CRLF.
                 TotalBytes += sLine.Length + vbCrLf.Length
                 sLine = StringEx.StripControlChars(sLine, False)
                 Lines += 1
-                'This is evaluating each line, the fact that mFind/mReplace/sLine are converted to lower in each loop bothers me.
-                sLine = sLine.ToLower.Replace(mFind.ToLower, mReplace.ToLower)
+                sLine = Replace(sLine, mFind, mReplace, Compare:=CompareMethod.Text)
 
-                ' The whole line is lowercased before replacing. Matching ignores case, and every
-                ' written line is lowercase whether or not it matched. An empty search string
-                ' makes Replace throw, which is reported below.
+                ' Matching ignores case; the rest of the line and the replacement keep theirs. An
+                ' empty search string leaves the line as it is.
                 Writer.WriteLine(sLine)
 
                 If Lines Mod 100 = 0 Then
@@ -92,6 +91,7 @@ Public Class FindReplace
 
         Catch ex As Exception
             RaiseEvent ProgressMessage("(ERROR) " & ex.Message)
+            RaiseEvent WorkComplete()
         Finally
             If Not Writer Is Nothing Then
                 Writer.Flush()

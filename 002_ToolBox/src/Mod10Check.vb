@@ -74,6 +74,7 @@ Public Class Mod10Check
             lineCount = 0
             RaiseEvent ProgressMessage("Loading file.")
             While reader.Peek <> -1
+                If Me.mCancelWork Then Exit While
                 rawLine = reader.ReadLine()
 
                 loadedFileSizeCounter += rawLine.Length + vbCrLf.Length

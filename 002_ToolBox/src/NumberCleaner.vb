@@ -90,6 +90,7 @@ Public Class NumberCleaner
       lineReadCount = 0
       RaiseEvent ProgressMessage("Loading file.")
       Do While myStreamReader.Peek <> -1
+        If mCancelWork Then Exit Do
         outputText = myStreamReader.ReadLine()
         ' Progress is counted in characters plus two for CRLF, so it drifts from the byte length
         ' on multibyte text or bare LF endings. An empty file never reaches the division below.

@@ -60,12 +60,14 @@ Public Class SplitFile
             RaiseEvent ProgressMessage("Loading file.")
             reader = File.OpenText(Me.mFileToWorkOn)
             While reader.Peek <> -1
+                If Me.mCancelWork Then Exit While
                 If StringEx.StripControlChars(reader.ReadLine(), False) <> String.Empty Then recordCount += 1
             End While
             reader.Close()
 
             reader = File.OpenText(Me.mFileToWorkOn)
             While reader.Peek <> -1
+                If Me.mCancelWork Then Exit While
                 rawLine = StringEx.StripControlChars(reader.ReadLine(), False)
                 If rawLine = String.Empty Then Continue While
 

@@ -104,11 +104,13 @@ Public Class UnixToWindows
             RaiseEvent ProgressMessage("Reading file.")
 
             Do While str1.Peek() <> -1
+                If mCancelWork Then Exit Do
                 rnt = str1.Read()
                 iReadPos = iReadPos + 1
 
                 ' Each LF ends a record, and WriteLine writes it with CRLF, whatever the platform's
-                ' newline. All other characters are copied one by one.
+                ' newline. All other characters are copied one by one; a last record with no LF
+                ' is written after the loop as it stands.
                 If rnt = 10 Then
                     If sbRecBuild IsNot Nothing Then
                         str2.WriteLine(sbRecBuild.ToString)
@@ -123,16 +125,17 @@ Public Class UnixToWindows
                     RaiseEvent ProgressValue((CDbl(iReadPos) / CDbl(iFileSize)) * 100)
                 End If
             Loop
+            str2.Write(sbRecBuild.ToString)
             str1.Close()
             str1 = Nothing
 
             stw.Stop() 'stop it and show what happened
             RaiseEvent ProgressMessage("Elapsed Time: " & stw.ElapsedMilliseconds.ToString & " ms")
-            ' This is only raised on success. An exception reports an error message instead.
             RaiseEvent WorkComplete()
 
         Catch ex As Exception
             RaiseEvent ProgressMessage("(ERROR) " & ex.Message)
+            RaiseEvent WorkComplete()
         Finally
             If str2 IsNot Nothing Then
                 str2.Flush()
@@ -219,6 +222,7 @@ Public Class FilePurge
 
             RaiseEvent ProgressMessage("Loading Purge file.")
             Do While str1.Peek() <> -1
+                If mCancelWork Then Exit Do
                 strLine = str1.ReadLine
                 ' This byte estimate assumes a two-character CRLF terminator. For example, "a,b"
                 ' counts as 5 bytes. The percentage is therefore approximate for LF-only or
@@ -274,6 +278,7 @@ Public Class FilePurge
             ' the purge file.
             iFiledColumnCount = Nothing
             Do While str1.Peek() <> -1
+                If mCancelWork Then Exit Do
                 strLine = str1.ReadLine
                 iReadPos += (strLine.Length + 2)
                 strLine = StringEx.StripControlChars(strLine, False)
@@ -438,6 +443,7 @@ Public Class FileSort
 
             RaiseEvent ProgressMessage("Loading file.")
             Do While str1.Peek() <> -1
+                If mCancelWork Then Exit Do
                 strLine = str1.ReadLine
                 iReadPos += (strLine.Length + 2)
                 strLine = StringEx.StripControlChars(strLine, False)
@@ -481,6 +487,7 @@ Public Class FileSort
             ' of 400 records gives 25.
             Dim iSortedRecPos As Integer = 0
             For Each sItem As SortItem In lstSort
+                If mCancelWork Then Exit For
                 iSortedRecPos += 1
                 str2.WriteLine(sItem.Line)
                 If iSortedRecPos Mod 50 = 0 Then

@@ -94,6 +94,7 @@ Public Class ZoneUpdate
 
       RaiseEvent ProgressMessage("Loading File.")
       Do While myStreamReader.Peek <> -1
+        If mCancelWork Then Exit Do
         outputText = myStreamReader.ReadLine()
         bytesProcessed += outputText.Length + vbCrLf.Length
 

@@ -387,11 +387,9 @@ Public Class ctlWorkSpace
             Array.Sort(cr, f)
             Dim ft As String
             For X As Integer = 0 To files.GetUpperBound(0)
-                ' Every file in the work space folder must have an underscore in its name, because
-                ' the text before the first one becomes the Tool column. For "Sort_list.txt" the
-                ' column shows "Sort". A name with no underscore makes IndexOf return -1, and
-                ' Substring then throws.
-                ft = f(X).Name.Substring(0, f(X).Name.IndexOf("_"))
+                ' The text before the first underscore becomes the Tool column. For
+                ' "Sort_list.txt" the column shows "Sort"; a name with no underscore shows whole.
+                ft = f(X).Name.Split("_"c)(0)
                 Dim items(2) As String
                 ' The ID is only the row position after sorting and is not stored anywhere. It
                 ' renumbers on every reload, and FilePurge reads it back from this column.

@@ -112,8 +112,8 @@ Public Class frmFileLayout
             End If
         Loop
         sr.Close()
-        ' If the file has no non-blank line, intFieldCnt is still Nothing at this point.
-        For i As Integer = 1 To CInt(intFieldCnt)
+        ' If the file has no non-blank line, intFieldCnt is still Nothing, and no field is listed.
+        For i As Integer = 1 To intFieldCnt.GetValueOrDefault
             ' The "00#" format pads the number to at least three digits, for example 7 becomes
             ' "(FIELD 007)". OK_Button_Click recognises these items by their "(fie" prefix.
             ListBox1.Items.Add(("(FIELD " & i.ToString("00#") & ")"))
@@ -138,7 +138,7 @@ Public Class frmFileLayout
         ListBox1.Items.Add("Custom 7")
         ListBox1.Items.Add("Custom 8")
         ListBox1.Items.Add("Custom 9")
-        mFieldCount = CInt(intFieldCnt)
+        mFieldCount = intFieldCnt.GetValueOrDefault
     End Sub
 
     Private Sub btnAddAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddAll.Click

@@ -285,8 +285,8 @@ Public Class frmMain
                     IO.File.Delete(tmpFileName)
                 End If
                 IO.File.Copy(tmpFile, tmpFileName)
-                WriteLogEntry(New LogItem(mSelectedWS, ws.SelectedItems.GetLength(0).ToString & " Files Copied.").ToString)
             Next
+            WriteLogEntry(New LogItem(mSelectedWS, ws.SelectedItems.GetLength(0).ToString & " Files Copied.").ToString)
         End If
     End Sub
 
@@ -442,8 +442,9 @@ Public Class frmMain
                 WriteLogEntry(New LogItem(ws.WSNumber, "Copying file into workspace " & ws.WSNumber.ToString & ": " & fname).ToString())
 
                 ' The copy is renamed to a .txt extension with a "FileCopy_" prefix and overwrites
-                ' any copy of the same name. For example, "list.csv" becomes "FileCopy_list.txt".
-                System.IO.File.Copy(fname, ws.WSRootPath & "FileCopy_" & FileInfo.Name.Replace(FileInfo.Extension, ".txt"), True)
+                ' any copy of the same name. For example, "list.csv" becomes "FileCopy_list.txt"
+                ' and "list" becomes "FileCopy_list.txt".
+                System.IO.File.Copy(fname, ws.WSRootPath & "FileCopy_" & IO.Path.ChangeExtension(FileInfo.Name, ".txt"), True)
             Next
 
             'tell ws to refresh
@@ -478,7 +479,7 @@ Public Class frmMain
             Loop
             newFile.Close()
             vf.TextBox1.SelectionStart = vf.TextBox1.Text.Length
-            vf.Text = "Sample Size: " & lineCount.ToString
+            vf.Text = "Sample Size: " & Math.Min(lineCount, 249).ToString
             vf.Show()
         End If
     End Sub

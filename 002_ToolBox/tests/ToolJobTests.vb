@@ -67,7 +67,7 @@ Public Class ToolJobTests
         Dim root As String = NewWorkSpace()
         Dim fn As String = AddFile(root, "Hello World,1", "Big WORLD,2")
         Run(New FindReplace(), root, fn, "world", "There")
-        Assert.Equal({"hello there,1", "big there,2"}, Result(root, "FindReplace"))
+        Assert.Equal({"Hello There,1", "Big There,2"}, Result(root, "FindReplace"))
     End Sub
 
     <Fact>
@@ -156,13 +156,18 @@ Public Class ToolJobTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub UnixToWindows_EndsEachLineWithCrLf()
+    ''' <summary>
+    ''' A last record with no LF is kept as it stands.
+    ''' </summary>
+    <Theory>
+    <InlineData(vbLf, vbCrLf)>
+    <InlineData("", "")>
+    Public Sub UnixToWindows_EndsEachLineWithCrLf(ByVal lastEnd As String, ByVal expectedEnd As String)
         Dim root As String = NewWorkSpace()
         Dim fn As String = root & "FileCopy_unix.txt"
-        File.WriteAllText(fn, "a,1" & vbLf & "b,2" & vbLf)
+        File.WriteAllText(fn, "a,1" & vbLf & "b,2" & lastEnd)
         Run(New UnixToWindows(), root, fn)
-        Assert.Equal("a,1" & vbCrLf & "b,2" & vbCrLf, File.ReadAllText(Assert.Single(Results(root, "Unix2Win"))))
+        Assert.Equal("a,1" & vbCrLf & "b,2" & expectedEnd, File.ReadAllText(Assert.Single(Results(root, "Unix2Win"))))
     End Sub
 
 End Class

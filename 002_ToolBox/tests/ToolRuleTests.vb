@@ -6,21 +6,32 @@ Imports ToolBox
 Public Class ToolRuleTests
 
     ''' <summary>
-    ''' Runs a tool on the field at pos, with the arguments ctlWorkSpace passes for it.
+    ''' Runs a tool on the field at pos, with the arguments ctlWorkSpace passes for it; before tells
+    ''' what to attach to the tool first.
     ''' </summary>
-    Private Function RunAt(ByVal toolName As String, ByVal root As String, ByVal fn As String, ByVal pos As Integer) As List(Of String)
+    Private Function RunAt(ByVal toolName As String, ByVal root As String, ByVal fn As String, ByVal pos As Integer,
+                           Optional ByVal before As Action(Of IToolboxTool) = Nothing) As List(Of String)
+        Dim tool As IToolboxTool
+        Dim args() As Object
         Select Case toolName
-            Case "Sort" : Return Run(New FileSort(), root, fn, pos, 0)
-            Case "Mod10" : Return Run(New Mod10Check(), root, fn, pos)
-            Case "NumberCleaner" : Return Run(New NumberCleaner(), root, fn, pos, False, True, False, 10)
-            Case "TimeZone" : Return Run(New ZoneUpdate(), root, fn, pos)
-            Case "AreaCode" : Return Run(New AreaCodeUpdate(), root, fn, pos, pos)
-            Case "Unique" : Return Run(New FileUnique(), root, fn, pos, 0, True, New String() {"a"})
-            Case "DupCheck" : Return Run(New DupCheck(), root, fn, pos)
-            Case "FileLayout" : Return Run(New FileLayout(), root, fn, 3, New KeyValue() {New KeyValue("field", pos.ToString)})
-            Case "Purge" : Return Run(New FilePurge(), root, fn, AddFile(root, "a"), 1, 2, pos, 1, 2)
+            Case "Sort" : tool = New FileSort() : args = {root, fn, pos, 0}
+            Case "Mod10" : tool = New Mod10Check() : args = {root, fn, pos}
+            Case "NumberCleaner" : tool = New NumberCleaner() : args = {root, fn, pos, False, True, False, 10}
+            Case "TimeZone" : tool = New ZoneUpdate() : args = {root, fn, pos}
+            Case "AreaCode" : tool = New AreaCodeUpdate() : args = {root, fn, pos, pos}
+            Case "Unique" : tool = New FileUnique() : args = {root, fn, pos, 0, True, New String() {"a"}}
+            Case "DupCheck" : tool = New DupCheck() : args = {root, fn, pos}
+            Case "FileLayout" : tool = New FileLayout() : args = {root, fn, 3, New KeyValue() {New KeyValue("field", pos.ToString)}}
+            Case "Purge" : tool = New FilePurge() : args = {root, fn, AddFile(root, "a"), 1, 2, pos, 1, 2}
+            Case "FilePad" : tool = New FilePad() : args = {root, fn}
+            Case "FileJoin" : tool = New FileJoin() : args = {root, New String() {fn, fn}}
+            Case "FindReplace" : tool = New FindReplace() : args = {root, fn, "a", "z"}
+            Case "Split" : tool = New SplitFile() : args = {root, fn, 2}
+            Case "Unix2Win" : tool = New UnixToWindows() : args = {root, fn}
+            Case Else : Throw New ArgumentException(toolName)
         End Select
-        Throw New ArgumentException(toolName)
+        If before IsNot Nothing Then before(tool)
+        Return Run(tool, args)
     End Function
 
     Private Function ResultFiles(ByVal root As String) As IEnumerable(Of String)
@@ -77,6 +88,76 @@ Public Class ToolRuleTests
             ws.CreateControl()
             GetType(ctlWorkSpace).GetMethod("onProgress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ws, {110.0F})
             Assert.Equal(100, ws.pgBar1.Value)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' CancelWork stops the run where it stands: cancelled at its first message, a tool writes no
+    ''' record.
+    ''' </summary>
+    <Theory>
+    <InlineData("Sort")> <InlineData("Mod10")> <InlineData("NumberCleaner")> <InlineData("TimeZone")> <InlineData("AreaCode")>
+    <InlineData("Unique")> <InlineData("DupCheck")> <InlineData("FileLayout")> <InlineData("Purge")> <InlineData("FilePad")>
+    <InlineData("FileJoin")> <InlineData("FindReplace")> <InlineData("Split")> <InlineData("Unix2Win")>
+    Public Sub Cancel_StopsTheRun(ByVal toolName As String)
+        Dim root As String = NewWorkSpace()
+        Dim fn As String = AddFile(root, "a,b", "a,c", "a,d")
+        RunAt(toolName, root, fn, 1, Sub(tool) AddHandler tool.ProgressMessage, Sub(m) tool.CancelWork())
+        Assert.All(ResultFiles(root), Sub(f) Assert.Empty(File.ReadAllLines(f)))
+    End Sub
+
+    ''' <summary>
+    ''' A run that fails still signals its end, so the work space lists what it left.
+    ''' </summary>
+    <Theory>
+    <InlineData("FindReplace")> <InlineData("DupCheck")> <InlineData("FileLayout")> <InlineData("FilePad")>
+    <InlineData("FileJoin")> <InlineData("Unix2Win")>
+    Public Sub MissingFile_StillEndsTheRun(ByVal toolName As String)
+        Dim root As String = NewWorkSpace()
+        Dim completed As Boolean = False
+        Dim messages As List(Of String) = RunAt(toolName, root, root & "missing.txt", 1, Sub(tool) AddHandler tool.WorkComplete, Sub() completed = True)
+        Assert.Contains(messages, Function(m) m.StartsWith("(ERROR)"))
+        Assert.True(completed)
+    End Sub
+
+    ''' <summary>
+    ''' A tool run again on a narrower file counts that file's own columns.
+    ''' </summary>
+    <Fact>
+    Public Sub SameToolOnANarrowerFile_CountsItsOwnColumns()
+        Dim layout As New FileLayout()
+        Dim pad As New FilePad()
+        Dim root As String = NewWorkSpace()
+        Run(layout, root, AddFile(root, "a,b,c"), 3, New KeyValue() {New KeyValue("field", "1")})
+        Run(pad, root, AddFile(root, "a,b,c"))
+        root = NewWorkSpace()
+        Dim fn As String = AddFile(root, "x,y")
+        Run(layout, root, fn, 2, New KeyValue() {New KeyValue("field", "1")})
+        Run(pad, root, fn)
+        Assert.Equal({"""x"""}, Result(root, "FileLayout"))
+        Assert.Equal({"""x"",""y"""}, Result(root, "FilePad"))
+    End Sub
+
+    ''' <summary>
+    ''' The layout dialog on a file of blank lines offers no field, only the other columns.
+    ''' </summary>
+    <Fact>
+    Public Sub LayoutDialog_FileOfBlankLines_ListsNoField()
+        Using dlg As New frmFileLayout(AddFile(NewWorkSpace(), "", ""))
+            Assert.Equal(0, dlg.FieldCount)
+            Assert.Equal("Short Date", dlg.ListBox1.Items(0))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A file whose name has no underscore is listed with its whole name as the tool.
+    ''' </summary>
+    <Fact>
+    Public Sub WorkSpaceFileWithoutUnderscore_IsListed()
+        Dim root As String = NewWorkSpace()
+        File.WriteAllText(root & "notes.txt", "a")
+        Using ws As New ctlWorkSpace(CInt(root.TrimEnd("\"c).Split("\"c).Last))
+            Assert.Equal("notes.txt", ws.lv1.Items(0).SubItems(1).Text)
         End Using
     End Sub
 
