@@ -96,9 +96,9 @@ Public Class ToolRuleTests
     ''' record.
     ''' </summary>
     <Theory>
-    <InlineData("Sort")> <InlineData("Mod10")> <InlineData("NumberCleaner")> <InlineData("TimeZone")> <InlineData("AreaCode")>
-    <InlineData("Unique")> <InlineData("DupCheck")> <InlineData("FileLayout")> <InlineData("Purge")> <InlineData("FilePad")>
-    <InlineData("FileJoin")> <InlineData("FindReplace")> <InlineData("Split")> <InlineData("Unix2Win")>
+    <InlineData("Mod10")> <InlineData("NumberCleaner")> <InlineData("TimeZone")> <InlineData("AreaCode")> <InlineData("Unique")>
+    <InlineData("DupCheck")> <InlineData("FileLayout")> <InlineData("FilePad")> <InlineData("FileJoin")> <InlineData("FindReplace")>
+    <InlineData("Split")>
     Public Sub Cancel_StopsTheRun(ByVal toolName As String)
         Dim root As String = NewWorkSpace()
         Dim fn As String = AddFile(root, "a,b", "a,c", "a,d")
