@@ -77,14 +77,14 @@ Public Class UnixToWindows
     End Sub
 
     Public Sub DoWork() Implements IToolboxTool.DoWork
-        Dim rnt As Integer
+        Dim iChar As Integer
 
         Dim iFileSize As Long = 0
         Dim iReadPos As Long = 0
         Dim OutputFile As String
         Dim sbRecBuild As New System.Text.StringBuilder
-        Dim str1 As System.IO.StreamReader = Nothing
-        Dim str2 As System.IO.StreamWriter = Nothing
+        Dim reader As System.IO.StreamReader = Nothing
+        Dim writer As System.IO.StreamWriter = Nothing
         Dim stw As New Stopwatch
 
         ' The root path is joined without a separator, so it must already end with one.
@@ -94,40 +94,40 @@ Public Class UnixToWindows
 
             stw.Start() 'start the watch
 
-            str1 = System.IO.File.OpenText(mFileToConvert)
-            str2 = System.IO.File.CreateText(OutputFile)
-            str2.NewLine = ControlChars.CrLf
+            reader = System.IO.File.OpenText(mFileToConvert)
+            writer = System.IO.File.CreateText(OutputFile)
+            writer.NewLine = ControlChars.CrLf
 
             Dim fiFileInuse As New System.IO.FileInfo(mFileToConvert)
 
             iFileSize = fiFileInuse.Length
             RaiseEvent ProgressMessage("Reading file.")
 
-            Do While str1.Peek() <> -1
+            Do While reader.Peek() <> -1
                 If mCancelWork Then Exit Do
-                rnt = str1.Read()
+                iChar = reader.Read()
                 iReadPos = iReadPos + 1
 
                 ' Each LF ends a record, and WriteLine writes it with CRLF, whatever the platform's
                 ' newline. All other characters are copied one by one; a last record with no LF
                 ' is written after the loop as it stands.
-                If rnt = 10 Then
+                If iChar = 10 Then
                     If sbRecBuild IsNot Nothing Then
-                        str2.WriteLine(sbRecBuild.ToString)
+                        writer.WriteLine(sbRecBuild.ToString)
                     End If
                     sbRecBuild = New StringBuilder
                 Else
-                    sbRecBuild.Append(ChrW(rnt))
+                    sbRecBuild.Append(ChrW(iChar))
                 End If
                 ' Progress is reported every 1024 characters. For example, 2048 characters read
                 ' from a 10240-byte file gives 20.
                 If iReadPos Mod 1024 = 0 Then
-                    RaiseEvent ProgressValue((CDbl(iReadPos) / CDbl(iFileSize)) * 100)
+                    RaiseEvent ProgressValue((iReadPos / iFileSize) * 100)
                 End If
             Loop
-            str2.Write(sbRecBuild.ToString)
-            str1.Close()
-            str1 = Nothing
+            writer.Write(sbRecBuild.ToString)
+            reader.Close()
+            reader = Nothing
 
             stw.Stop() 'stop it and show what happened
             RaiseEvent ProgressMessage("Elapsed Time: " & stw.ElapsedMilliseconds.ToString & " ms")
@@ -137,13 +137,13 @@ Public Class UnixToWindows
             RaiseEvent ProgressMessage("(ERROR) " & ex.Message)
             RaiseEvent WorkComplete()
         Finally
-            If str2 IsNot Nothing Then
-                str2.Flush()
-                str2.Close()
+            If writer IsNot Nothing Then
+                writer.Flush()
+                writer.Close()
             End If
 
-            If str1 IsNot Nothing Then
-                str1.Close()
+            If reader IsNot Nothing Then
+                reader.Close()
             End If
 
         End Try
@@ -190,18 +190,18 @@ Public Class FilePurge
 
     Public Sub DoWork() Implements IToolboxTool.DoWork
 
-        Dim iFiledColumnCount As Integer?
+        Dim iColumnCount As Integer?
         Dim lstPurge As List(Of String)
         Dim iFileSizeWork As Long = 0
         Dim iLineWarnings As Integer = 0
         Dim iReadPos As Long = 0
-        Dim strPosition As Integer = 0
+        Dim iLineNumber As Integer = 0
         Dim strLine As String = String.Empty
         Dim stw As New Stopwatch
-        Dim strStatusBuf() As String
-        Dim strRecsReady() As String
-        Dim str1 As System.IO.StreamReader = Nothing
-        Dim str2 As System.IO.StreamWriter = Nothing
+        Dim strPurgeFields() As String
+        Dim strFields() As String
+        Dim reader As System.IO.StreamReader = Nothing
+        Dim writer As System.IO.StreamWriter = Nothing
         Dim OutputFile As String
 
         OutputFile = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
@@ -216,14 +216,14 @@ Public Class FilePurge
         Try
             iFileSizeWork = New System.IO.FileInfo(mPurgeFile).Length
 
-            str1 = System.IO.File.OpenText(mPurgeFile)
-            str2 = System.IO.File.CreateText(OutputFile)
-            strPosition = 0
+            reader = System.IO.File.OpenText(mPurgeFile)
+            writer = System.IO.File.CreateText(OutputFile)
+            iLineNumber = 0
 
             RaiseEvent ProgressMessage("Loading Purge file.")
-            Do While str1.Peek() <> -1
+            Do While reader.Peek() <> -1
                 If mCancelWork Then Exit Do
-                strLine = str1.ReadLine
+                strLine = reader.ReadLine
                 ' This byte estimate assumes a two-character CRLF terminator. For example, "a,b"
                 ' counts as 5 bytes. The percentage is therefore approximate for LF-only or
                 ' multi-byte files.
@@ -231,38 +231,38 @@ Public Class FilePurge
                 strLine = StringEx.StripControlChars(strLine, False)
                 ' Line numbers count blank lines too, so the numbers in messages match the
                 ' physical lines of the file.
-                strPosition += 1
-                If strPosition Mod 50 = 0 Then
-                    RaiseEvent ProgressValue((CDbl(iReadPos) / CDbl(iFileSizeWork)) * 100)
+                iLineNumber += 1
+                If iLineNumber Mod 50 = 0 Then
+                    RaiseEvent ProgressValue((iReadPos / iFileSizeWork) * 100)
                 End If
                 If strLine = String.Empty Then Continue Do
-                strStatusBuf = StringEx.SplitQuoted(strLine, ",", """")
+                strPurgeFields = StringEx.SplitQuoted(strLine, ",", """")
 
                 ' The first non-empty record fixes the column count. Any later record with a
                 ' different count aborts the run and deletes the partial output.
-                If iFiledColumnCount IsNot Nothing Then
-                    If strStatusBuf.GetLength(0) <> CInt(iFiledColumnCount) Then
-                        RaiseEvent ProgressMessage("Purge file is malformed at line " & strPosition.ToString & ", Run FilePad to fix.")
-                        str2.Flush()
-                        str2.Close()
-                        str1.Close()
-                        str2 = Nothing
-                        str1 = Nothing
+                If iColumnCount IsNot Nothing Then
+                    If strPurgeFields.GetLength(0) <> iColumnCount Then
+                        RaiseEvent ProgressMessage("Purge file is malformed at line " & iLineNumber.ToString & ", Run FilePad to fix.")
+                        writer.Flush()
+                        writer.Close()
+                        reader.Close()
+                        writer = Nothing
+                        reader = Nothing
                         System.IO.File.Delete(OutputFile)
                         Exit Try
                     End If
                 Else ' First record  Storing amount of Columns in each
-                    iFiledColumnCount = strStatusBuf.GetLength(0)
+                    iColumnCount = strPurgeFields.GetLength(0)
                 End If
 
-                If mPurgePos > strStatusBuf.GetLength(0) Then
+                If mPurgePos > strPurgeFields.GetLength(0) Then
                     iLineWarnings += 1
                 Else
                     ' Field positions are 1-based. A position of 1 selects the first column.
-                    lstPurge.Add(strStatusBuf(mPurgePos - 1).ToLower)
+                    lstPurge.Add(strPurgeFields(mPurgePos - 1).ToLower)
                 End If
             Loop
-            str1.Close()
+            reader.Close()
             RaiseEvent ProgressMessage("Sorting Purge file.")
             ' BinarySearch below only works on a list sorted with the same default string comparer
             ' it uses. Both values are lower-cased, so matching ignores case.
@@ -271,66 +271,66 @@ Public Class FilePurge
             RaiseEvent ProgressMessage("Loading file to purge.")
             iFileSizeWork = New System.IO.FileInfo(mFileToWorkOn).Length
             iReadPos = 0
-            str1 = System.IO.File.OpenText(mFileToWorkOn)
+            reader = System.IO.File.OpenText(mFileToWorkOn)
 
-            strPosition = 0
+            iLineNumber = 0
             ' The column count is reset because the file to purge may have a different width from
             ' the purge file.
-            iFiledColumnCount = Nothing
-            Do While str1.Peek() <> -1
+            iColumnCount = Nothing
+            Do While reader.Peek() <> -1
                 If mCancelWork Then Exit Do
-                strLine = str1.ReadLine
+                strLine = reader.ReadLine
                 iReadPos += (strLine.Length + 2)
                 strLine = StringEx.StripControlChars(strLine, False)
-                strPosition += 1
-                If strPosition Mod 50 = 0 Then
-                    RaiseEvent ProgressValue((CDbl(iReadPos) / CDbl(iFileSizeWork)) * 100)
+                iLineNumber += 1
+                If iLineNumber Mod 50 = 0 Then
+                    RaiseEvent ProgressValue((iReadPos / iFileSizeWork) * 100)
                 End If
                 If strLine = String.Empty Then Continue Do
-                strRecsReady = StringEx.SplitQuoted(strLine, ",", """")
+                strFields = StringEx.SplitQuoted(strLine, ",", """")
 
-                If iFiledColumnCount IsNot Nothing Then
-                    If strRecsReady.GetLength(0) <> CInt(iFiledColumnCount) Then
-                        RaiseEvent ProgressMessage("File is malformed at line " & strPosition.ToString & ", Run FilePad to fix.")
-                        str2.Flush()
-                        str2.Close()
-                        str1.Close()
-                        str2 = Nothing
-                        str1 = Nothing
+                If iColumnCount IsNot Nothing Then
+                    If strFields.GetLength(0) <> iColumnCount Then
+                        RaiseEvent ProgressMessage("File is malformed at line " & iLineNumber.ToString & ", Run FilePad to fix.")
+                        writer.Flush()
+                        writer.Close()
+                        reader.Close()
+                        writer = Nothing
+                        reader = Nothing
                         System.IO.File.Delete(OutputFile)
 
                         Exit Do
                     End If
                 Else ' First record  Storing amount of Columns in each
-                    iFiledColumnCount = strRecsReady.GetLength(0)
+                    iColumnCount = strFields.GetLength(0)
                 End If
 
-                If mFileToWorkOnPos > strRecsReady.GetLength(0) Then
+                If mFileToWorkOnPos > strFields.GetLength(0) Then
                     iLineWarnings += 1
                 Else
                     ' A non-negative result means the key was found. A record with too few columns
                     ' for the field position is counted as a warning and left out of the output.
-                    If lstPurge.BinarySearch(strRecsReady(mFileToWorkOnPos - 1).ToLower) > -1 Then
+                    If lstPurge.BinarySearch(strFields(mFileToWorkOnPos - 1).ToLower) > -1 Then
                         ' The status is appended as an extra quoted column, so every output record
                         ' has one more column than the input.
-                        str2.WriteLine(strLine & ",""Match""")
+                        writer.WriteLine(strLine & ",""Match""")
                     Else
-                        str2.WriteLine(strLine & ",""Not Found""")
+                        writer.WriteLine(strLine & ",""Not Found""")
                     End If
                 End If
             Loop
             stw.Stop() 'stop it and show what happened
 
         Catch ex As Exception
-            RaiseEvent ProgressMessage("(ERROR) at line " & strPosition.ToString & ". " & ex.Message)
+            RaiseEvent ProgressMessage("(ERROR) at line " & iLineNumber.ToString & ". " & ex.Message)
         Finally
-            If str2 IsNot Nothing Then
-                str2.Flush()
-                str2.Close()
+            If writer IsNot Nothing Then
+                writer.Flush()
+                writer.Close()
             End If
 
-            If str1 IsNot Nothing Then
-                str1.Close()
+            If reader IsNot Nothing Then
+                reader.Close()
             End If
 
         End Try
@@ -415,17 +415,17 @@ Public Class FileSort
 
     Public Sub DoWork() Implements IToolboxTool.DoWork
 
-        Dim iFiledColumnCount As Integer?
+        Dim iColumnCount As Integer?
         Dim lstSort As List(Of SortItem)
         Dim iFileSizeWork As Long = 0
         Dim iLineWarnings As Integer = 0
         Dim iReadPos As Long = 0
-        Dim strPosition As Integer = 0
+        Dim iLineNumber As Integer = 0
         Dim strLine As String = String.Empty
         Dim stw As New Stopwatch
-        Dim strStatusBuf() As String
-        Dim str1 As System.IO.StreamReader = Nothing
-        Dim str2 As System.IO.StreamWriter = Nothing
+        Dim strFields() As String
+        Dim reader As System.IO.StreamReader = Nothing
+        Dim writer As System.IO.StreamWriter = Nothing
         Dim OutputFile As String
 
         OutputFile = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
@@ -437,43 +437,43 @@ Public Class FileSort
         Try
             iFileSizeWork = New System.IO.FileInfo(mFileToWorkOn).Length
 
-            str1 = System.IO.File.OpenText(mFileToWorkOn)
-            str2 = System.IO.File.CreateText(OutputFile)
-            strPosition = 0
+            reader = System.IO.File.OpenText(mFileToWorkOn)
+            writer = System.IO.File.CreateText(OutputFile)
+            iLineNumber = 0
 
             RaiseEvent ProgressMessage("Loading file.")
-            Do While str1.Peek() <> -1
+            Do While reader.Peek() <> -1
                 If mCancelWork Then Exit Do
-                strLine = str1.ReadLine
+                strLine = reader.ReadLine
                 iReadPos += (strLine.Length + 2)
                 strLine = StringEx.StripControlChars(strLine, False)
-                strPosition += 1
-                If strPosition Mod 50 = 0 Then
-                    RaiseEvent ProgressValue((CDbl(iReadPos) / CDbl(iFileSizeWork)) * 100)
+                iLineNumber += 1
+                If iLineNumber Mod 50 = 0 Then
+                    RaiseEvent ProgressValue((iReadPos / iFileSizeWork) * 100)
                 End If
                 If strLine = String.Empty Then Continue Do
-                strStatusBuf = StringEx.SplitQuoted(strLine, ",", """")
+                strFields = StringEx.SplitQuoted(strLine, ",", """")
 
-                If iFiledColumnCount IsNot Nothing Then
-                    If strStatusBuf.GetLength(0) <> CInt(iFiledColumnCount) Then
-                        RaiseEvent ProgressMessage("File is malformed at line " & strPosition.ToString & ", Run FilePad to fix.")
-                        str2.Flush()
-                        str2.Close()
-                        str1.Close()
-                        str2 = Nothing
-                        str1 = Nothing
+                If iColumnCount IsNot Nothing Then
+                    If strFields.GetLength(0) <> iColumnCount Then
+                        RaiseEvent ProgressMessage("File is malformed at line " & iLineNumber.ToString & ", Run FilePad to fix.")
+                        writer.Flush()
+                        writer.Close()
+                        reader.Close()
+                        writer = Nothing
+                        reader = Nothing
                         System.IO.File.Delete(OutputFile)
 
                         Exit Try 'Exit the Try because it needs to be closed and removed
                     End If
                 Else ' First record  Storing amount of Columns in each
-                    iFiledColumnCount = strStatusBuf.GetLength(0)
+                    iColumnCount = strFields.GetLength(0)
                 End If
 
-                If mFieldPos > strStatusBuf.GetLength(0) Then
+                If mFieldPos > strFields.GetLength(0) Then
                     iLineWarnings += 1
                 Else
-                    Call lstSort.Add(New SortItem(strStatusBuf(mFieldPos - 1), mDataType, strLine))
+                    Call lstSort.Add(New SortItem(strFields(mFieldPos - 1), mDataType, strLine))
                 End If
 
             Loop
@@ -489,23 +489,23 @@ Public Class FileSort
             For Each sItem As SortItem In lstSort
                 If mCancelWork Then Exit For
                 iSortedRecPos += 1
-                str2.WriteLine(sItem.Line)
+                writer.WriteLine(sItem.Line)
                 If iSortedRecPos Mod 50 = 0 Then
-                    RaiseEvent ProgressValue((CDbl(iSortedRecPos) / CDbl(iSortedRecTotal)) * 100)
+                    RaiseEvent ProgressValue((iSortedRecPos / iSortedRecTotal) * 100)
                 End If
             Next
             stw.Stop() 'stop it and show what happened
 
         Catch ex As Exception
-            RaiseEvent ProgressMessage("(ERROR) at line " & strPosition.ToString & ". " & ex.Message)
+            RaiseEvent ProgressMessage("(ERROR) at line " & iLineNumber.ToString & ". " & ex.Message)
         Finally
-            If str2 IsNot Nothing Then
-                str2.Flush()
-                str2.Close()
+            If writer IsNot Nothing Then
+                writer.Flush()
+                writer.Close()
             End If
 
-            If str1 IsNot Nothing Then
-                str1.Close()
+            If reader IsNot Nothing Then
+                reader.Close()
             End If
 
         End Try
@@ -548,8 +548,6 @@ Public Class FileSort
         Sub New(ByVal skey As String, ByVal iDataType As Integer, ByVal sLine As String)
             Dim strKey As String = String.Empty
 
-            Dim strm As New System.IO.MemoryStream
-
             Try
 
                 ' Any data type other than 0, 1 or 2 leaves the key empty, so all records compare
@@ -590,11 +588,7 @@ Public Class FileSort
             If Not TypeOf obj Is SortItem Then Throw New Exception("Object is not MyObject")
             Dim o As SortItem = CType(obj, SortItem)
             ' String keys compare with the current culture's rules, not ordinal order.
-            Dim RetCt As Integer = Me.Key.CompareTo(o.Key)
-            If RetCt = 0 Then
-                RetCt = Me.Key.CompareTo(o.Key)
-            End If
-            Return RetCt
+            Return Me.Key.CompareTo(o.Key)
         End Function
     End Class
 
