@@ -30,11 +30,7 @@ Public Class DupCheck
 
             Dim rhs As DupCheck.DupItem
             rhs = CType(obj, DupItem)
-            Dim iResult As Integer = Value.CompareTo(rhs.Value)
-            If iResult = 0 Then
-                iResult = Value.CompareTo(rhs.Value)
-            End If
-            Return iResult
+            Return Value.CompareTo(rhs.Value)
 
         End Function
 
@@ -94,12 +90,12 @@ Public Class DupCheck
         ' Keyed by line number; both passes count every line, blank ones included, so the keys
         ' match.
         Dim DupDict As New Dictionary(Of Integer, Boolean)
-        Dim Fields As Integer
+        Dim Lines As Integer
         Dim iSkipped As Integer
         Dim TotalBytes As Long
         Dim BytesRead As Long
         Dim sLine As String
-        Dim sTempInputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
+        Dim sOutputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
         Try
 
@@ -116,9 +112,9 @@ Public Class DupCheck
                 ' Estimated bytes: characters plus 2 for CRLF, so "a,b" counts 5.
                 BytesRead += sLine.Length + vbCrLf.Length
                 sLine = StringEx.StripControlChars(sLine, False)
-                Fields += 1
+                Lines += 1
 
-                If Fields Mod 100 = 0 Then
+                If Lines Mod 100 = 0 Then
                     ' Report progress based on percentage of Bytes processed:
                     RaiseEvent ProgressValue(BytesRead / TotalBytes * 100)
                 End If
@@ -137,7 +133,7 @@ Public Class DupCheck
                     If iWidth.HasValue AndAlso arLine.GetLength(0) <> iWidth Then
                         ' Exit Try skips sorting and export, so no output rows are written and
                         ' WorkComplete is not raised.
-                        RaiseEvent ProgressMessage("File is malformed at line " & Fields.ToString() & ", Run FilePad to fix.")
+                        RaiseEvent ProgressMessage("File is malformed at line " & Lines.ToString() & ", Run FilePad to fix.")
                         Reader.Close()
 
                         Exit Try
@@ -154,7 +150,7 @@ Public Class DupCheck
                         ' them out.
                         iSkipped += 1
                     Else
-                        DupList.Add(New DupItem(Fields, arLine(mFieldPos - 1)))
+                        DupList.Add(New DupItem(Lines, arLine(mFieldPos - 1)))
                     End If
 
                 End If
@@ -177,17 +173,14 @@ Public Class DupCheck
             Dim iDuplicateCount As Integer
             Dim sVal As String
             Dim sValNext As String
-            ' The line count of the first pass, for the export pass's progress.
-            Dim iLines As Integer = Fields
-
-            Fields = DupList.Count
+            Dim Items As Integer = DupList.Count
             ' Every item is compared with the one after it and the one before, so each item of a
             ' run of equal values is a duplicate.
-            For i = 0 To Fields - 1 Step 1
+            For i = 0 To Items - 1 Step 1
                 sVal = DupList(i).Value
 
                 ' Check forward
-                If i + 1 <= Fields - 1 Then
+                If i + 1 <= Items - 1 Then
                     sValNext = DupList(i + 1).Value
                     If sVal = sValNext OrElse (i > 0 AndAlso sVal = DupList(i - 1).Value) Then
                         DupList(i).Duplicate = True
@@ -196,7 +189,7 @@ Public Class DupCheck
                     ' Line numbers are unique, so Add never meets an existing key.
                     DupDict.Add(DupList(i).LineNumber, DupList(i).Duplicate)
                     If i Mod 1000 = 0 Then
-                        RaiseEvent ProgressValue(i / Fields * 100)
+                        RaiseEvent ProgressValue(i / Items * 100)
                     End If
                 Else
                     ' Check backward
@@ -213,7 +206,7 @@ Public Class DupCheck
             Reader = System.IO.File.OpenText(mFileToDup)
             RaiseEvent ProgressMessage("Exporting Data.")
             ' Appends, creating the file if absent.
-            Writer = System.IO.File.AppendText(sTempInputFile)
+            Writer = System.IO.File.AppendText(sOutputFile)
             Dim sDup As String = String.Empty
             Dim LineNumber As Integer
             Do While Reader.Peek <> -1
@@ -238,7 +231,7 @@ Public Class DupCheck
 
                 If LineNumber Mod 100 = 0 Then
                     ' Report progress based on percentage of lines processed:
-                    RaiseEvent ProgressValue(LineNumber / iLines * 100)
+                    RaiseEvent ProgressValue(LineNumber / Lines * 100)
                 End If
 
             Loop

@@ -50,12 +50,12 @@ Public Class FileJoin
         Dim BytesRead As Long
         Dim Lines As Integer
         Dim sLine As String
-        Dim sTempInputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
+        Dim sOutputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
         Try
 
             sw.Start()
-            Writer = System.IO.File.CreateText(sTempInputFile)
+            Writer = System.IO.File.CreateText(sOutputFile)
 
             For Each sFile As String In mFiles
                 ' All sizes are summed first so progress covers the whole job. A missing file

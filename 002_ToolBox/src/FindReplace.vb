@@ -51,10 +51,10 @@ Public Class FindReplace
         'Time how long this tool took.
 
         Dim FileSize As Long
-        Dim TotalBytes As Long
+        Dim BytesRead As Long
         Dim Lines As Integer
         Dim sLine As String
-        Dim sTempInputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
+        Dim sOutputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
         Try
             sw.Start()
@@ -63,14 +63,14 @@ Public Class FindReplace
             FileSize = oFileInfo.Length
             Reader = System.IO.File.OpenText(mFileTo)
             ' Overwrites any existing file of the same name.
-            Writer = System.IO.File.CreateText(sTempInputFile)
+            Writer = System.IO.File.CreateText(sOutputFile)
             RaiseEvent ProgressMessage("Loading file.")
             Do While Reader.Peek <> -1
                 If mCancelWork Then Exit Do
 
                 sLine = Reader.ReadLine
                 ' Estimated bytes: characters plus 2 for CRLF.
-                TotalBytes += sLine.Length + vbCrLf.Length
+                BytesRead += sLine.Length + vbCrLf.Length
                 sLine = StringEx.StripControlChars(sLine, False)
                 Lines += 1
                 sLine = Replace(sLine, mFind, mReplace, Compare:=CompareMethod.Text)
@@ -81,7 +81,7 @@ Public Class FindReplace
 
                 If Lines Mod 100 = 0 Then
                     ' Report progress based on percentage of Bytes processed:
-                    RaiseEvent ProgressValue(TotalBytes / FileSize * 100)
+                    RaiseEvent ProgressValue(BytesRead / FileSize * 100)
                 End If
             Loop
 
