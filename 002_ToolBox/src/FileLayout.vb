@@ -8,8 +8,8 @@ Public Class FileLayout
     Implements IToolboxTool
 
 #Region "Memeber Variables"
-    Private mfieldCount2 As Integer?
-    Private mFieldCount1 As Integer
+    Private mColumnCount As Integer?
+    Private mFieldCount As Integer
     Private mAutoIncrementStart As Integer
 
     Private mExportOrder() As KeyValue
@@ -51,7 +51,7 @@ Public Class FileLayout
     Public Sub SetArguments(ByVal ParamArray arg() As Object) Implements IToolboxTool.SetArguments
         Me.mWSRootPath = CType(arg(0), String)
         Me.mFileTo = CType(arg(1), String)
-        Me.mFieldCount1 = CType(arg(2), Integer)
+        Me.mFieldCount = CType(arg(2), Integer)
         Me.mExportOrder = CType(arg(3), KeyValue())
 
         For Each kv As KeyValue In Me.mExportOrder
@@ -70,19 +70,19 @@ Public Class FileLayout
 
         Dim lineCount As Integer
         Dim rawLine As String
-        Dim fieldCount As String()
+        Dim fields As String()
         Dim autoIncrement As Integer = Me.mAutoIncrementStart
         ' The root path is joined without a separator, so it must already end with one.
-        Dim fileMapSource As String =
+        Dim outputFile As String =
             Me.mWSRootPath & Me.mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
         Dim reader As StreamReader = Nothing
         Dim writer As StreamWriter = Nothing
         Dim sw As New Stopwatch
         Dim sourceFileSize As Long
-        Dim t1() As String
-        Dim idx As Integer
-        Dim tmp As String
+        Dim parts() As String
+        Dim length As Integer
+        Dim value As String
         Dim kv As KeyValue
 
         Try
@@ -90,9 +90,9 @@ Public Class FileLayout
 
             sourceFileSize = New FileInfo(Me.mFileTo).Length
             reader = File.OpenText(Me.mFileTo)
-            writer = File.CreateText(fileMapSource)
+            writer = File.CreateText(outputFile)
             RaiseEvent ProgressMessage("Loading file.")
-            Me.mfieldCount2 = Nothing
+            Me.mColumnCount = Nothing
             While reader.Peek <> -1
                 If Me.mCancelWork Then Exit While
                 rawLine = reader.ReadLine()
@@ -111,13 +111,13 @@ Public Class FileLayout
                 ' malformed-line message gives the physical line number.
                 If Not String.IsNullOrEmpty(rawLine) Then
                     Dim nsb As Text.StringBuilder
-                    fieldCount = StringEx.SplitQuoted(rawLine, ",", """")
+                    fields = StringEx.SplitQuoted(rawLine, ",", """")
 
                     ' The first non-empty line fixes the expected column count. It is cleared
                     ' before each run, so a later run on the same instance counts its own file.
-                    If Me.mfieldCount2 Is Nothing Then
-                        Me.mfieldCount2 = fieldCount.GetLength(0)
-                    ElseIf fieldCount.GetLength(0) <> Me.mfieldCount2 Then
+                    If Me.mColumnCount Is Nothing Then
+                        Me.mColumnCount = fields.GetLength(0)
+                    ElseIf fields.GetLength(0) <> Me.mColumnCount Then
                         RaiseEvent ProgressMessage(String.Concat("File is malformed at line ", lineCount.ToString, ", Run FilePad to fix."))
                         reader.Close()
                         writer.Close()
@@ -125,7 +125,7 @@ Public Class FileLayout
                         ' has been closed. Exit Try skips WorkComplete, so a malformed file ends
                         ' the run with only the message.
                         writer = Nothing
-                        File.Delete(fileMapSource)
+                        File.Delete(outputFile)
                         Exit Try
                     End If
 
@@ -138,8 +138,8 @@ Public Class FileLayout
 
                                 ' The column number is 1-based. A column past the end of the row
                                 ' gives an empty quoted value.
-                                If CInt(kv.Value) - 1 < fieldCount.GetLength(0) Then
-                                    nsb.Append(String.Concat(",""", fieldCount((CInt(kv.Value) - 1))))
+                                If CInt(kv.Value) - 1 < fields.GetLength(0) Then
+                                    nsb.Append(String.Concat(",""", fields((CInt(kv.Value) - 1))))
                                 Else
                                     nsb.Append(",""")
                                 End If
@@ -181,38 +181,38 @@ Public Class FileLayout
                                 ' The value is "column,length" with a 1-based column. For "3,4" on
                                 ' a field of "123456789", right gives "6789" and left gives
                                 ' "1234". A field shorter than the length is written whole.
-                                t1 = kv.Value.Split(","c)
+                                parts = kv.Value.Split(","c)
                                 nsb.Append(",""")
-                                tmp = fieldCount(CInt(t1(0)) - 1)
-                                idx = CInt(t1(1))
-                                If tmp.Length >= idx Then
-                                    nsb.Append(Right(tmp, idx))
+                                value = fields(CInt(parts(0)) - 1)
+                                length = CInt(parts(1))
+                                If value.Length >= length Then
+                                    nsb.Append(Right(value, length))
                                 Else
-                                    nsb.Append(tmp)
+                                    nsb.Append(value)
                                 End If
                                 nsb.Append(""""c)
                             Case "left"
-                                t1 = kv.Value.Split(","c)
+                                parts = kv.Value.Split(","c)
                                 nsb.Append(",""")
-                                tmp = fieldCount(CInt(t1(0)) - 1)
-                                idx = CInt(t1(1))
-                                If tmp.Length >= idx Then
-                                    nsb.Append(Left(tmp, idx))
+                                value = fields(CInt(parts(0)) - 1)
+                                length = CInt(parts(1))
+                                If value.Length >= length Then
+                                    nsb.Append(Left(value, length))
                                 Else
-                                    nsb.Append(tmp)
+                                    nsb.Append(value)
                                 End If
                                 nsb.Append(""""c)
                             Case "parse l"
                                 ' ParseField returns its own quoted pair, so only the separating
                                 ' comma is added here.
                                 nsb.Append(",")
-                                nsb.Append(Me.ParseField(fieldCount, kv.Value, False))
+                                nsb.Append(Me.ParseField(fields, kv.Value, False))
                             Case "parse r"
                                 nsb.Append(",")
-                                nsb.Append(Me.ParseField(fieldCount, kv.Value, True))
+                                nsb.Append(Me.ParseField(fields, kv.Value, True))
                             Case "join"
                                 nsb.Append(",""")
-                                nsb.Append(Me.JoinField(fieldCount, kv.Value))
+                                nsb.Append(Me.JoinField(fields, kv.Value))
                                 nsb.Append(""""c)
                         End Select
                     Next
@@ -252,27 +252,27 @@ Public Class FileLayout
     ''' itself contain "+".
     ''' </summary>
     Private Function JoinField(ByVal rec As String(), ByVal joinarg As String) As String
-        Dim s1() As String
+        Dim pieces() As String
         Dim idx As Integer
-        Dim s2 As String = String.Empty
-        Dim s3 As String = String.Empty
-        Dim i1 As Integer
-        Dim s4 As String
+        Dim piece As String = String.Empty
+        Dim joined As String = String.Empty
+        Dim column As Integer
+        Dim literal As String
         idx = 0
         If joinarg.Length > 0 AndAlso joinarg.IndexOf("+") > -1 Then
-            s1 = joinarg.Split("+"c)
-            For idx = 0 To s1.GetUpperBound(0)
-                s2 = s1(idx).Trim
-                If Integer.TryParse(s2, i1) Then
-                    s3 &= rec(CInt(s2) - 1)
+            pieces = joinarg.Split("+"c)
+            For idx = 0 To pieces.GetUpperBound(0)
+                piece = pieces(idx).Trim
+                If Integer.TryParse(piece, column) Then
+                    joined &= rec(column - 1)
                 Else
-                    s4 = s1(idx).Trim
-                    s4 = s4.Substring(1, s4.Length - 2)
-                    s3 &= s4
+                    literal = pieces(idx).Trim
+                    literal = literal.Substring(1, literal.Length - 2)
+                    joined &= literal
                 End If
             Next
         End If
-        Return s3
+        Return joined
     End Function
 
     ''' <summary>
@@ -284,55 +284,52 @@ Public Class FileLayout
     Private Function ParseField(ByVal rec As String(), ByVal _
         parg As String, ByVal fromright As Boolean) As String
 
-        Dim s0() As String
+        Dim parts() As String
         Dim field As Integer
         Dim charCode As Integer
-        Dim tmp As String = ""
-        Dim tmp2 As String = ""
+        Dim value As String = ""
+        Dim result As String = ""
         Dim idx As Integer
 
-        Dim i1 As Integer
         If parg.Length > 1 AndAlso parg.IndexOf(",") > -1 Then
-            s0 = parg.Split(","c)
-            If Integer.TryParse(s0(0), i1) Then
-                field = CInt(s0(0).Trim)
-                If Integer.TryParse(s0(1), i1) Then
-                    charCode = CInt(s0(1))
+            parts = parg.Split(","c)
+            If Integer.TryParse(parts(0), field) Then
+                If Integer.TryParse(parts(1), charCode) Then
 
                     If fromright Then
-                        tmp = rec(field - 1).Trim
+                        value = rec(field - 1).Trim
                         Try
                             ' Chr maps codes above 127 through the system ANSI code page. Codes it
                             ' rejects fall to the Catch, which returns the untrimmed field
                             ' unquoted as a single column.
-                            idx = tmp.LastIndexOf(Chr(charCode))
+                            idx = value.LastIndexOf(Chr(charCode))
                             If idx > -1 Then
-                                tmp2 = String.Concat("""", tmp.Substring(0, idx), """,""", tmp.Substring(idx + 1), """")
+                                result = String.Concat("""", value.Substring(0, idx), """,""", value.Substring(idx + 1), """")
                             Else
                                 ' A missing character still yields two empty columns, so the
                                 ' column count of the row does not change.
-                                tmp2 = """"",""""" 'return a NULL.
+                                result = """"",""""" 'return a NULL.
                             End If
                         Catch
-                            tmp2 = rec(field - 1)
+                            result = rec(field - 1)
                         End Try
                     Else
-                        tmp = rec(field - 1).Trim
+                        value = rec(field - 1).Trim
                         Try
-                            idx = tmp.IndexOf(Chr(charCode))
+                            idx = value.IndexOf(Chr(charCode))
                             If idx > -1 Then
-                                tmp2 = String.Concat("""", tmp.Substring(0, idx), """,""", tmp.Substring(idx + 1), """")
+                                result = String.Concat("""", value.Substring(0, idx), """,""", value.Substring(idx + 1), """")
                             Else
-                                tmp2 = """"",""""" 'return a NULL.
+                                result = """"",""""" 'return a NULL.
                             End If
                         Catch
-                            tmp2 = rec(field - 1)
+                            result = rec(field - 1)
                         End Try
                     End If
                 End If
             End If
         End If
-        Return tmp2
+        Return result
     End Function
 
 #End Region

@@ -58,9 +58,9 @@ Public Class FilePad
         Dim sourceFileSize As Long
         Dim lineCount As Integer
         Dim rawLine As String
-        Dim fieldCount() As String
+        Dim fields() As String
         Dim fileSizeCounter As Long
-        Dim fileMapSource As String =
+        Dim outputFile As String =
             Me.mWSRootPath & Me.mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
         Try
@@ -68,7 +68,7 @@ Public Class FilePad
 
             sourceFileSize = New FileInfo(Me.mFileTo).Length
             reader = File.OpenText(Me.mFileTo)
-            writer = File.CreateText(fileMapSource)
+            writer = File.CreateText(outputFile)
             RaiseEvent ProgressMessage("Loading file.")
             Me.mFieldCount = Nothing
             While reader.Peek <> -1
@@ -83,13 +83,13 @@ Public Class FilePad
                 ' Blank lines are ignored when measuring, and the second pass drops them from the
                 ' output.
                 If rawLine <> String.Empty Then
-                    fieldCount = StringEx.SplitQuoted(rawLine, ",", """")
+                    fields = StringEx.SplitQuoted(rawLine, ",", """")
                     If Not Me.mFieldCount Is Nothing Then
-                        If fieldCount.GetLength(0) > Me.mFieldCount Then
-                            Me.mFieldCount = fieldCount.GetLength(0)
+                        If fields.GetLength(0) > Me.mFieldCount Then
+                            Me.mFieldCount = fields.GetLength(0)
                         End If
                     Else
-                        Me.mFieldCount = fieldCount.GetLength(0)
+                        Me.mFieldCount = fields.GetLength(0)
                     End If
                 End If
 
@@ -115,18 +115,18 @@ Public Class FilePad
                 lineCount += 1
 
                 If rawLine <> String.Empty Then
-                    fieldCount = StringEx.SplitQuoted(rawLine, ",", """")
-                    If fieldCount.GetLength(0) < Me.mFieldCount Then
+                    fields = StringEx.SplitQuoted(rawLine, ",", """")
+                    If fields.GetLength(0) < Me.mFieldCount Then
                         ' The added slots are Nothing, which the builder appends as nothing, so
                         ' padded columns come out as "".
-                        ReDim Preserve fieldCount(Me.mFieldCount - 1)
+                        ReDim Preserve fields(Me.mFieldCount - 1)
                     End If
 
                     Dim sb As New Text.StringBuilder
                     For i As Integer = 0 To Me.mFieldCount - 1
                         sb.Append(",")
                         sb.Append(""""c)
-                        sb.Append(fieldCount(i))
+                        sb.Append(fields(i))
                         sb.Append(""""c)
                     Next
 

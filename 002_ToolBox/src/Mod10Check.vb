@@ -45,7 +45,7 @@ Public Class Mod10Check
 
     Public Sub DoWork() Implements IToolboxTool.DoWork
         Dim lineCount As Integer
-        Dim totalLineCount As Long
+        Dim totalBytes As Long
         Dim loadedFileSizeCounter As Long
         Dim warningCount As Integer
         Dim rawLine As String
@@ -53,23 +53,21 @@ Public Class Mod10Check
         Dim txtQualifier As String = """"
         Dim reader As StreamReader = Nothing
         Dim writer As StreamWriter = Nothing
-        Dim fieldCount1 As Integer?
-        Dim fieldCount2 As String()
+        Dim columnCount As Integer?
+        Dim fields As String()
         Dim valid As Integer = 0
         Dim invalid As Integer = 0
         Dim sw As New Stopwatch
 
-        Dim fileMapSource As String =
+        Dim outputFile As String =
             Me.mWSRootPath & Me.mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
         sw.Start()
         Try
-            ' This holds the file length in bytes and is the denominator for the progress
-            ' percentage.
-            totalLineCount = New FileInfo(Me.mFileToWorkOn).Length
+            totalBytes = New FileInfo(Me.mFileToWorkOn).Length
 
             reader = File.OpenText(Me.mFileToWorkOn)
-            writer = File.CreateText(fileMapSource)
+            writer = File.CreateText(outputFile)
 
             lineCount = 0
             RaiseEvent ProgressMessage("Loading file.")
@@ -85,7 +83,7 @@ Public Class Mod10Check
                 ' Progress fires before blank lines are skipped, so blank lines count toward the
                 ' every-50 interval.
                 If lineCount Mod 50 = 0 Then
-                    RaiseEvent ProgressValue((loadedFileSizeCounter / totalLineCount) *
+                    RaiseEvent ProgressValue((loadedFileSizeCounter / totalBytes) *
                         100)
                 End If
 
@@ -94,11 +92,11 @@ Public Class Mod10Check
                 End If
 
                 'validate the file format...
-                fieldCount2 = StringEx.SplitQuoted(rawLine, delim, txtQualifier)
-                If fieldCount1 Is Nothing Then
-                    fieldCount1 = fieldCount2.GetLength(0)
+                fields = StringEx.SplitQuoted(rawLine, delim, txtQualifier)
+                If columnCount Is Nothing Then
+                    columnCount = fields.GetLength(0)
                 Else
-                    If fieldCount2.GetLength(0) <> fieldCount1 Then
+                    If fields.GetLength(0) <> columnCount Then
                         RaiseEvent ProgressMessage(String.Concat("File is malformed at line ", lineCount.ToString, ", Run FilePad to fix."))
                         writer.Flush()
                         writer.Close()
@@ -110,17 +108,17 @@ Public Class Mod10Check
                         writer = Nothing
                         reader = Nothing
 
-                        File.Delete(fileMapSource)
+                        File.Delete(outputFile)
                         Exit While
                     End If
                 End If
 
                 ' Rows with too few columns are counted as warnings and left out of the output.
-                If Me.mCCPos > fieldCount2.GetLength(0) Then
+                If Me.mCCPos > fields.GetLength(0) Then
                     warningCount += 1
                 Else
                     Dim l As New Luhn
-                    If l.IsValid(fieldCount2(Me.mCCPos - 1)) Then
+                    If l.IsValid(fields(Me.mCCPos - 1)) Then
                         valid += 1
                         rawLine = String.Concat(rawLine, ",""", "Valid CC", """")
                     Else

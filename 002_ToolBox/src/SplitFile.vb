@@ -52,7 +52,7 @@ Public Class SplitFile
         Dim recordsWritten As Integer
         Dim filesWritten As Integer
         Dim fileRecords As Integer
-        Dim fileSize As Integer
+        Dim fileRecordLimit As Integer
 
         sw.Start()
         Try
@@ -74,8 +74,8 @@ Public Class SplitFile
                 If writer Is Nothing Then
                     ' When the count doesn't divide evenly the first files take one record more:
                     ' 10 records in 3 files gives 4, 3 and 3.
-                    fileSize = recordCount \ Me.mFileCount
-                    If filesWritten < recordCount Mod Me.mFileCount Then fileSize += 1
+                    fileRecordLimit = recordCount \ Me.mFileCount
+                    If filesWritten < recordCount Mod Me.mFileCount Then fileRecordLimit += 1
                     writer = File.CreateText(Me.mWSRootPath & Me.mToolName & "_" & StringEx.RandomString(8) & ".txt")
                     filesWritten += 1
                     fileRecords = 0
@@ -84,7 +84,7 @@ Public Class SplitFile
                 writer.WriteLine(rawLine)
                 fileRecords += 1
                 recordsWritten += 1
-                If fileRecords = fileSize Then
+                If fileRecords = fileRecordLimit Then
                     writer.Close()
                     writer = Nothing
                 End If
