@@ -48,7 +48,7 @@ Public Class AreaCodeUpdate
     Dim warningCount As Integer = 0
     Dim lineReadCount As Integer = 0
     Dim outputText As String = String.Empty
-    Dim tempFileName As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
+    Dim outputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
     Dim watch As New Stopwatch
     watch.Start()
@@ -62,7 +62,7 @@ Public Class AreaCodeUpdate
       Do While myStreamReader.Peek <> -1
 
         ' Lines are zip,areacode; only lines with exactly two fields are kept.
-        Dim columns() As String = myStreamReader.ReadLine().Split(CType(",", Char))
+        Dim columns() As String = myStreamReader.ReadLine().Split(","c)
         lineReadCount += 1
 
         If columns.GetLength(0) = 2 Then
@@ -84,7 +84,7 @@ Public Class AreaCodeUpdate
 
       totalBytes = New FileInfo(mFileToWorkOn).Length
       myStreamReader = File.OpenText(mFileToWorkOn)
-      myStreamWriter = File.CreateText(tempFileName)
+      myStreamWriter = File.CreateText(outputFile)
       lineReadCount = 0
 
       RaiseEvent ProgressMessage("Loading File.")
@@ -97,13 +97,13 @@ Public Class AreaCodeUpdate
 
         lineReadCount += 1
         If lineReadCount Mod 50 = 0 Then
-          RaiseEvent ProgressValue(CType((bytesProcessed / totalBytes) * 100, Single))
+          RaiseEvent ProgressValue((bytesProcessed / totalBytes) * 100)
         End If
 
         If outputText <> String.Empty Then
           Dim columns() As String = StringEx.SplitQuoted(outputText, ",", """")
 
-          If columnCount Is Nothing = False Then
+          If columnCount IsNot Nothing Then
             If columns.GetLength(0) <> columnCount Then
               RaiseEvent ProgressMessage("File is malformed at line " & lineReadCount.ToString & ", Run FilePad to fix.")
               myStreamWriter.Flush()
@@ -111,7 +111,7 @@ Public Class AreaCodeUpdate
               myStreamReader.Close()
               myStreamWriter = Nothing
               myStreamReader = Nothing
-              File.Delete(tempFileName)
+              File.Delete(outputFile)
               Exit Do
             End If
           Else

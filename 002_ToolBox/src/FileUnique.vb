@@ -2,7 +2,7 @@ Imports System
 Imports System.IO
 
 ''' <summary>
-''' Copies to a temp file only the rows whose chosen field is in the filter list. The field can
+''' Copies to a result file only the rows whose chosen field is in the filter list. The field can
 ''' first be cut to its first or last N characters. Rows are written unchanged.
 ''' </summary>
 Public Class FileUnique
@@ -50,7 +50,7 @@ Public Class FileUnique
     Dim lineReadCount As Integer = 0
     Dim exportCount As Integer = 0
     Dim outputText As String = String.Empty
-    Dim tempFileName As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
+    Dim outputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
     Dim watch As New Stopwatch
     watch.Start()
@@ -58,7 +58,7 @@ Public Class FileUnique
     Try
       totalBytes = New FileInfo(mFileToWorkOn).Length
       myStreamReader = File.OpenText(mFileToWorkOn)
-      myStreamWriter = File.CreateText(tempFileName)
+      myStreamWriter = File.CreateText(outputFile)
       lineReadCount = 0
 
       ' BinarySearch needs the array sorted with the same default string comparer it searches
@@ -75,13 +75,13 @@ Public Class FileUnique
 
         lineReadCount += 1
         If lineReadCount Mod 50 = 0 Then
-          RaiseEvent ProgressValue(CType((bytesProcessed / totalBytes) * 100, Single))
+          RaiseEvent ProgressValue((bytesProcessed / totalBytes) * 100)
         End If
 
         If outputText <> String.Empty Then
           Dim columns() As String = StringEx.SplitQuoted(outputText, ",", """")
 
-          If columnCount Is Nothing = False Then
+          If columnCount IsNot Nothing Then
             If columns.GetLength(0) <> columnCount Then
               RaiseEvent ProgressMessage("File is malformed at line " & lineReadCount.ToString & ", Run FilePad to fix.")
               myStreamWriter.Flush()
@@ -89,7 +89,7 @@ Public Class FileUnique
               myStreamReader.Close()
               myStreamWriter = Nothing
               myStreamReader = Nothing
-              File.Delete(tempFileName)
+              File.Delete(outputFile)
               Exit Do
             End If
           Else

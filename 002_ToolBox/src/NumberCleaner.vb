@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Timers
 
 ''' <summary>
-''' Cleans one column of a comma-separated file and writes each row to a temp file with two quoted
+''' Cleans one column of a comma-separated file and writes each row to a result file with two quoted
 ''' columns appended: a pattern result and the cleaned value.
 ''' </summary>
 Public Class NumberCleaner
@@ -52,7 +52,7 @@ Public Class NumberCleaner
     Dim lineReadCount As Integer = 0
     Dim outputText As String = String.Empty
     ' The root path is joined without a separator, so it must already end in one.
-    Dim tempFileName As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
+    Dim outputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
     Dim patternList As New List(Of String)
     Dim watch As New Stopwatch
@@ -86,7 +86,7 @@ Public Class NumberCleaner
 
       totalBytes = New FileInfo(mFileToWorkOn).Length
       myStreamReader = File.OpenText(mFileToWorkOn)
-      myStreamWriter = File.CreateText(tempFileName)
+      myStreamWriter = File.CreateText(outputFile)
       lineReadCount = 0
       RaiseEvent ProgressMessage("Loading file.")
       Do While myStreamReader.Peek <> -1
@@ -100,15 +100,15 @@ Public Class NumberCleaner
 
         lineReadCount += 1
         If lineReadCount Mod 50 = 0 Then
-          RaiseEvent ProgressValue(CType((bytesProcessed / totalBytes) * 100, Single))
+          RaiseEvent ProgressValue((bytesProcessed / totalBytes) * 100)
         End If
 
         If outputText <> String.Empty Then
           Dim columns() As String = StringEx.SplitQuoted(outputText, ",", """")
 
           ' The first non-empty line, header included, fixes the column count. Any later mismatch
-          ' stops the run and deletes the temp file.
-          If columnCount Is Nothing = False Then
+          ' stops the run and deletes the result file.
+          If columnCount IsNot Nothing Then
             If columns.GetLength(0) <> columnCount Then
               RaiseEvent ProgressMessage("File is malformed at line " & lineReadCount.ToString & ", Run FilePad to fix.")
               myStreamWriter.Flush()
@@ -117,7 +117,7 @@ Public Class NumberCleaner
               ' Cleared so the Finally block does not close them a second time.
               myStreamWriter = Nothing
               myStreamReader = Nothing
-              File.Delete(tempFileName)
+              File.Delete(outputFile)
               Exit Do
             End If
           Else
@@ -148,14 +148,14 @@ Public Class NumberCleaner
 
             ' Stays "0" when the cleaned value is empty.
             Dim patternMatch As String = "0"
-            Dim patternCount As Integer = patternList.Count - 1
+            Dim lastPattern As Integer = patternList.Count - 1
 
             If btn <> String.Empty Then
 
               If mUsePatternFile Then
                 ' The first matching Like pattern wins. With no match the result is the length, so
                 ' "5551234" gives "7".
-                For x As Integer = 0 To patternCount
+                For x As Integer = 0 To lastPattern
                   If btn Like patternList(x) Then
                     patternMatch = "Pattern Match"
                     Exit For

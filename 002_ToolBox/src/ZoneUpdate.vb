@@ -2,14 +2,13 @@ Imports System.IO
 Imports System.Timers
 
 ''' <summary>
-''' Appends a quoted time-zone column and writes each row to a temp file. The zone is looked up from
-''' the first three digits of a ten-digit phone number.
+''' Appends a quoted time-zone column and writes each row to a result file. The zone is looked up
+''' from the first three digits of a ten-digit phone number.
 ''' </summary>
 Public Class ZoneUpdate
   Implements IToolboxTool
 
   Private mPhoneNumberPos As Integer
-  Private mZipCodePos As Integer
   Private mFileToWorkOn As String
   Private mWSRootPath As String
   Private mRunning As Boolean = False
@@ -48,7 +47,7 @@ Public Class ZoneUpdate
     Dim warningCount As Integer = 0
     Dim lineReadCount As Integer = 0
     Dim outputText As String = String.Empty
-    Dim tempFileName As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
+    Dim outputFile As String = mWSRootPath & mToolName & "_" & StringEx.RandomString(8) & ".txt"
 
     Dim watch As New Stopwatch
     watch.Start()
@@ -63,7 +62,7 @@ Public Class ZoneUpdate
 
         ' Zones.txt is split on plain commas with no quote handling. Only lines with exactly two
         ' fields are kept, as key and zone; keys are not trimmed.
-        Dim columns() As String = myStreamReader.ReadLine().Split(CType(",", Char))
+        Dim columns() As String = myStreamReader.ReadLine().Split(","c)
         lineReadCount += 1
 
         If columns.GetLength(0) = 2 Then
@@ -88,7 +87,7 @@ Public Class ZoneUpdate
 
       totalBytes = New FileInfo(mFileToWorkOn).Length
       myStreamReader = File.OpenText(mFileToWorkOn)
-      myStreamWriter = File.CreateText(tempFileName)
+      myStreamWriter = File.CreateText(outputFile)
       ' Reset because the zone load used the same counter.
       lineReadCount = 0
 
@@ -102,13 +101,13 @@ Public Class ZoneUpdate
 
         lineReadCount += 1
         If lineReadCount Mod 50 = 0 Then
-          RaiseEvent ProgressValue(CType((bytesProcessed / totalBytes) * 100, Single))
+          RaiseEvent ProgressValue((bytesProcessed / totalBytes) * 100)
         End If
 
         If outputText <> String.Empty Then
           Dim columns() As String = StringEx.SplitQuoted(outputText, ",", """")
 
-          If columnCount Is Nothing = False Then
+          If columnCount IsNot Nothing Then
             If columns.GetLength(0) <> columnCount Then
               RaiseEvent ProgressMessage("File is malformed at line " & lineReadCount.ToString & ", Run FilePad to fix.")
               myStreamWriter.Flush()
@@ -116,28 +115,28 @@ Public Class ZoneUpdate
               myStreamReader.Close()
               myStreamWriter = Nothing
               myStreamReader = Nothing
-              File.Delete(tempFileName)
+              File.Delete(outputFile)
               Exit Do
             End If
           Else
             columnCount = columns.GetLength(0)
           End If
 
-          ' Rows too short for a configured column are counted as warnings and not written.
-          If mPhoneNumberPos > columns.GetLength(0) Or mZipCodePos > columns.GetLength(0) Then
+          ' Rows too short for the phone column are counted as warnings and not written.
+          If mPhoneNumberPos > columns.GetLength(0) Then
             warningCount += 1
           Else
             ' Only digits are kept, so "(555) 123-4567" gives "5551234567" and the key "555".
             ' Eleven digits with a leading 1 stay "Unknown".
             Dim phone As String = StringEx.ReturnNumeric(columns(mPhoneNumberPos - 1))
-            Dim zip As String = String.Empty
+            Dim areaCode As String = String.Empty
             Dim zone As String = "Unknown"
 
             If phone.Length = 10 Then
-              zip = phone.Substring(0, 3)
+              areaCode = phone.Substring(0, 3)
 
-              If zoneDictionary.ContainsKey(zip) Then
-                zone = zoneDictionary.Item(zip)
+              If zoneDictionary.ContainsKey(areaCode) Then
+                zone = zoneDictionary.Item(areaCode)
               End If
             End If
 
