@@ -305,7 +305,7 @@ Public Class ctlWorkSpace
     ''' <summary>
     ''' When cliked in list box change work space.
     ''' </summary>
-    Private Sub lv1_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lv1.MouseDown
+    Private Sub lv1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lv1.MouseDown
         ' Wired to MouseDown, so pressing any mouse button over the list raises it.
         RaiseEvent SelectedWorkSpace(mWsNumber)
     End Sub
@@ -518,7 +518,6 @@ Public Class ctlWorkSpace
     End Function
 
     Private Function FileJoin() As Boolean
-        Dim ret As Boolean = False
         Dim files As New List(Of String)
         Dim dlg As frmFileJoin = New frmFileJoin()
         ' Join needs at least two selected files. They are passed in list order, which is oldest
@@ -534,8 +533,7 @@ Public Class ctlWorkSpace
         ' Join and Pad need no options, so the tool is created straight away and True is returned.
         mTool = New FileJoin()
         mTool.SetArguments(mWSRootPath, files.ToArray)
-        ret = True
-        Return ret
+        Return True
     End Function
 
     Private Function FileLayout() As Boolean
@@ -563,7 +561,6 @@ Public Class ctlWorkSpace
     End Function
 
     Private Function FilePad() As Boolean
-        Dim ret As Boolean = False
         Dim fn As String = String.Empty
         If lv1.Items.Count = 0 Then
             fn = mWsFI.FullName
@@ -580,7 +577,6 @@ Public Class ctlWorkSpace
     End Function
 
     Private Function Mod10Check() As Boolean
-        Dim ret As Boolean = False
         Dim fn As String = String.Empty
         Dim dlg As frmMod10Check = New frmMod10Check()
         If lv1.Items.Count = 0 Then
@@ -603,7 +599,6 @@ Public Class ctlWorkSpace
     End Function
 
     Private Function NumberCleaner() As Boolean
-        Dim ret As Boolean = False
         Dim fn As String = String.Empty
         Dim dlg As frmNumberCleaner = New frmNumberCleaner()
         If lv1.Items.Count = 0 Then
@@ -747,7 +742,6 @@ Public Class ctlWorkSpace
     End Function
 
     Private Function UnixToWindows() As Boolean
-        Dim ret As Boolean = False
         Dim fn As String = String.Empty
         If lv1.Items.Count = 0 Then
             fn = mWsFI.FullName
@@ -760,8 +754,7 @@ Public Class ctlWorkSpace
         End If
         mTool = New UnixToWindows()
         mTool.SetArguments(mWSRootPath, fn)
-        ret = True
-        Return ret
+        Return True
     End Function
 
 #End Region

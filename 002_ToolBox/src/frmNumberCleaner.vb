@@ -33,7 +33,7 @@ Public Class frmNumberCleaner
     ''' <summary>
     ''' The help file is looked up in the program's startup folder.
     ''' </summary>
-    Private Sub frmBTNCleaner_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
+    Private Sub frmNumberCleaner_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
         Help.ShowHelp(Me, Application.StartupPath & "\TM Toolbox.chm", HelpNavigator.Topic, "html\hs170.htm")
     End Sub
 

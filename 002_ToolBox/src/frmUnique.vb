@@ -46,7 +46,7 @@ Public Class frmUnique
         '***************************************************
         Dim blnLeft As Boolean
         Dim line As String
-        Dim lstFld As Integer
+        Dim intFldPos As Integer
         Dim strKey As String
         Dim width As Integer
         ' Disabled during the read; re-enabled after the Try, so an exception cannot leave it off.
@@ -61,7 +61,7 @@ Public Class frmUnique
             ' An empty or zero field position leaves both lists and the counts empty.
             If Me.txtValue.Text.Length > 0 Then
                 If CInt(Me.txtValue.Text) > 0 Then
-                    lstFld = CInt(Me.txtValue.Text)
+                    intFldPos = CInt(Me.txtValue.Text)
                     ' An empty length box makes CInt throw, and the Catch below reports it.
                     width = CInt(txtLength.Text)
                     blnLeft = rbtLeft.Checked
@@ -75,12 +75,12 @@ Public Class frmUnique
                                 If arr IsNot Nothing Then
                                     ' Field position is 1-based. Exit Try stops the whole read, so
                                     ' values from earlier lines stay listed and counted.
-                                    If lstFld > arr.GetLength(0) Then
+                                    If intFldPos > arr.GetLength(0) Then
                                         MessageBox.Show("File is malformed. Run file pad to fix.",
                                                         "WELDAZO Toolbox", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                         Exit Try
                                     Else
-                                        strKey = arr(lstFld - 1)
+                                        strKey = arr(intFldPos - 1)
                                     End If
                                     ' A width of 0 means the value is not cut.
                                     If width > 0 Then
@@ -219,7 +219,6 @@ Public Class frmUnique
         Else
             Dim sb As New Text.StringBuilder
             Dim item As String
-            Dim template As String = "{0} = {1}"
             ' The Else guarantees at least one key, so the upper bound is never -1.
             Dim arr(mCounts.Count - 1) As String
             'Copy keys to array and sort.
