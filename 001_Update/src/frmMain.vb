@@ -3,15 +3,14 @@ Imports System.IO
 
 Public Class frmMain
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim IntCurrentVersionNumber As Integer = 0
         Dim IntServerVersionNumber As Integer = 0
-        Dim StrURL As String = String.Empty
 
         Dim StrParams As String = String.Empty
 
         Dim l_sLine As String
-        Dim l_sUpdateMessage As List(Of String) = New List(Of String)
+        Dim l_sUpdateLines As List(Of String) = New List(Of String)
 
         Try
 
@@ -46,9 +45,7 @@ Public Class frmMain
                 Exit Sub
             End If
 
-            StrURL = StrServer
-
-            GetHTTPFile(StrURL, Application.StartupPath + "\update.tmp")
+            GetHTTPFile(StrServer, Application.StartupPath + "\update.tmp")
 
             If System.IO.File.Exists(Application.StartupPath + "\update.tmp") Then
 
@@ -57,27 +54,27 @@ Public Class frmMain
                     While l_oReader.Peek <> -1
                         l_sLine = l_oReader.ReadLine
                         If l_sLine <> String.Empty Then
-                            l_sUpdateMessage.Add(l_sLine)
+                            l_sUpdateLines.Add(l_sLine)
                         End If
                     End While
                 End Using
 
 
-                If l_sUpdateMessage.Count >= 2 Then
+                If l_sUpdateLines.Count >= 2 Then
                     'first line is version
-                    IntServerVersionNumber = Integer.Parse(l_sUpdateMessage(0).Replace(".", ""))
+                    IntServerVersionNumber = Integer.Parse(l_sUpdateLines(0).Replace(".", ""))
 
                     If IntCurrentVersionNumber < IntServerVersionNumber Then
 
 
-                        For Idx As Integer = 1 To l_sUpdateMessage.Count - 1
+                        For Idx As Integer = 1 To l_sUpdateLines.Count - 1
 
                             Dim StrFiles() As String
                             Dim StrLocalFile As String
                             Dim StrLocalBack As String
 
 
-                            StrFiles = l_sUpdateMessage(Idx).Split(",")
+                            StrFiles = l_sUpdateLines(Idx).Split(","c)
 
                             StrLocalFile = GetLocalPath(StrFiles(1))
 
@@ -155,11 +152,11 @@ Public Class frmMain
             oWriteStream = System.IO.File.Create(localName)
 
             Do
-                intSize = oReadStream.Read(oBuffer, 0, 1024)
+                intSize = oReadStream.Read(oBuffer, 0, oBuffer.Length)
 
                 If intSize > 0 Then
                     oWriteStream.Write(oBuffer, 0, intSize)
-                    intCurPos += 1024
+                    intCurPos += oBuffer.Length
                     If intCurPos < ProgressBar1.Maximum Then
                         ProgressBar1.Value = intCurPos
                     End If
